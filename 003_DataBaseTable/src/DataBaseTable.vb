@@ -1,0 +1,184 @@
+Imports System.Data.OleDb
+Imports System.Data
+
+Public Class DataBaseTable
+
+    Public locitems As New DataTable
+    Public Item As DataRowCollection
+    Public datatyps As New DataTable
+
+    Public Function GetId(ByVal id As Integer) As DataRow
+        Dim temp As DataRow = Nothing
+        Dim rows As DataRow() = Me.locitems.Select("id = '" & id.ToString & "'")
+        If rows.Length = 1 Then
+            temp = rows(0)
+        End If
+        Return temp
+    End Function
+
+    Public Function GetColumn(ByVal colname As String, ByVal colvalue As String) As DataRow
+        Dim temp As DataRow = Nothing
+        Dim j As Integer
+        For j = 0 To Me.locitems.Columns.Count - 1
+            If (Me.locitems.Columns.Item(j).ColumnName = colname) Then
+                Exit For
+            End If
+        Next
+        ' datatyps is read by position, so its rows must follow the same order as the columns
+        ' of locitems, each with a "typ" letter.
+        Dim typ As String = datatyps.Rows(j).Item("typ")
+        Dim rows As DataRow()
+        ' Only "S" columns get quotes in the filter; every other type puts colvalue in as it
+        ' stands.
+        If typ = "S" Then
+            rows = Me.locitems.Select(colname & " = '" & colvalue & "'")
+        Else
+            rows = Me.locitems.Select(colname & " = " & colvalue)
+        End If
+
+        ' A row comes back only on exactly one match; none or several give Nothing.
+        If rows.Length = 1 Then
+            temp = rows(0)
+        End If
+        Return temp
+    End Function
+
+    Public Sub Delete(ByVal id As Integer)
+        Dim row As DataRow
+        For Each row In Me.locitems.Rows
+            If CInt(row.Item("id")) = id Then
+                ' Exit For stops the loop, because Delete may remove the row from the
+                ' collection being looped over.
+                row.Delete()
+                Exit For
+            End If
+        Next
+
+    End Sub
+
+    Public Sub Update(ByVal row As DataRow)
+        Dim r As Data.DataRow
+        For Each r In Me.locitems.Rows
+            If CInt(r.Item("id")) = CInt(row.Item("id")) Then
+                r.ItemArray = row.ItemArray
+            End If
+        Next
+    End Sub
+
+    Function NextId() As Integer
+        Dim max As Integer = 0
+        Dim i As Object
+        For Each i In Me.locitems.Rows
+            If CInt(i.Item("id")) > max Then
+                max = i.Item("id")
+            End If
+        Next
+        ' An empty table gives 1; ids 3 and 7 give 8.
+        max += 1
+        Return max
+    End Function
+
+    Public Sub ReadFromFile(ByVal filename As String, ByVal tablename As String)
+
+        Dim cn As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & filename)
+        Dim dr As OleDbDataReader
+        Dim s As String
+        Dim i As Integer
+        Dim newrow As String()
+        Dim command As New OleDbCommand
+        ' The buffer is sized once and reused for every record, because Rows.Add copies the
+        ' values into the new row.
+        ReDim newrow(Me.locitems.Columns.Count - 1)
+
+        s = "SELECT "
+        Dim col As DataColumn
+        For Each col In Me.locitems.Columns
+            s &= col.ColumnName & ", "
+        Next
+        s = s.Substring(0, s.Length - 2)
+        s &= " FROM " & tablename
+        command.CommandText = s
+        cn.Open()
+        command.Connection = cn
+        Me.locitems.Rows.Clear()
+        dr = command.ExecuteReader()
+        Do While dr.Read()
+            For i = 0 To Me.locitems.Columns.Count - 1
+                Try
+                    ' A value that cannot be stored as a string, such as a database null,
+                    ' falls back to a default for its type letter. A letter not listed keeps
+                    ' the previous row's value in this slot.
+                    newrow(i) = dr(i)
+                Catch e As Exception
+                    Select Case Me.datatyps.Rows(i).Item("typ")
+                        Case "I"
+                            newrow(i) = 0
+                        Case "S"
+                            newrow(i) = ""
+                        Case "D"
+                            newrow(i) = 0.0
+                        Case "B"
+                            newrow(i) = False
+                    End Select
+
+                End Try
+            Next
+            Me.locitems.Rows.Add(DirectCast(newrow, Object()))
+        Loop
+        dr.Close()
+        command.Dispose()
+        cn.Close()
+    End Sub
+
+    Public Sub WriteToFile(ByVal filename As String, ByVal tablename As String)
+        Dim command As New System.Data.OleDb.OleDbCommand(), reader As System.Data.OleDb.OleDbDataReader
+        Dim providerString As String
+        Dim sql As String, sql1 As String
+        Dim row As DataRow
+        Dim cn As New OleDbConnection()
+        Dim H As String
+        Dim j As Integer
+        Dim s1 As System.Data.OleDb.OleDbCommand = New System.Data.OleDb.OleDbCommand
+
+        ' The file's table is emptied first and then refilled from memory. INSERT has no
+        ' column list, so the column order must match the file's table.
+        sql = "DELETE FROM " & tablename
+        sql1 = "INSERT INTO " & tablename & " VALUES ("
+
+        providerString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & filename
+        cn = New OleDbConnection(providerString)
+        cn.Open()
+        command.Connection = cn
+        command.CommandText = sql
+        reader = command.ExecuteReader()
+        reader.Close()
+        command.Dispose()
+        For Each row In Me.locitems.Rows
+            H = sql1
+            s1.Parameters.Clear()
+            For j = 0 To Me.locitems.Columns.Count - 1
+                ' OLE DB binds "?" by position, so parameters must be added in column order.
+                ' The "@p" names do not matter.
+                H &= "?, "
+                Select Case datatyps.Rows(j).Item("typ").ToString
+                    Case "S"
+                        s1.Parameters.AddWithValue("@p" & j.ToString, row(j).ToString)
+                    Case "D"
+                        s1.Parameters.AddWithValue("@p" & j.ToString, CDbl(row(j)))
+                    Case Else
+                        s1.Parameters.AddWithValue("@p" & j.ToString, row(j))
+                End Select
+            Next
+
+            H = H.Substring(0, H.Length - 2)
+            H &= ")"
+            s1.CommandText = H
+            s1.Connection = cn
+            reader = s1.ExecuteReader()
+            s1.Dispose()
+            reader.Close()
+        Next
+        cn.Close()
+    End Sub
+
+End Class
