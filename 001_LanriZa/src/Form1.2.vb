@@ -8,6 +8,9 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' Mono raises Load again when ShowInTaskbar recreates the window in LoadAction2; the
+        ' start-up runs once.
+        If StartUpForm.IsDisposed Then Exit Sub
         Me.Visible = False
         StartUpForm.Show()
         ' Loading is deferred to a timer tick so the startup form can show before the slow file

@@ -5,14 +5,14 @@ Public Class dbLanguageNames_cls
     Inherits DataBaseTable.DataBaseTable
 
     Public Sub New()
-        With locitems.Columns : .Add("id") : .Add("kolonne") : .Add("R407Cdoc") : End With
+        With locitems.Columns : .Add("id") : .Add("kolonne") : .Add("R407Cdoc") : .Add("ATEXdoc") : End With
         Item = locitems.Rows
         With datatyps.Columns : .Add("typ") : End With
-        With datatyps.Rows : .Add(New Object() {"I"}) : .Add(New Object() {"S"}) : .Add(New Object() {"S"}) : End With
+        With datatyps.Rows : .Add(New Object() {"I"}) : .Add(New Object() {"S"}) : .Add(New Object() {"S"}) : .Add(New Object() {"S"}) : End With
     End Sub
 
     ''' <summary>
-    ''' Only id and kolonne are filled. The R407Cdoc cell is left empty for rows added here.
+    ''' Only id and kolonne are filled. The R407Cdoc and ATEXdoc cells are left empty for rows added here.
     ''' </summary>
     Public Sub Add(ByVal LanguageName As String)
         Dim i As Integer = locitems.Columns.Count
