@@ -40,6 +40,8 @@ Partial Public Class Form1
         InitializeMenu()
         ' Must precede InitializeProject, which takes its defaults from compressor row 0.
         LoadCompressors()
+        ' Without a catalogue LoadCompressors has closed the form, and the start ends here.
+        If IsDisposed Then Exit Sub
         DefineRefrigerantList()
         DefineCompressorGroupList2()
         InitializeProject()

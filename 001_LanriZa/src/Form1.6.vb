@@ -84,7 +84,7 @@ Partial Public Class Form1
             Else
                 GoTo nopic
             End If
-            imagepic = Image.FromFile(imagefile)
+            imagepic = Image.FromStream(IO.File.OpenRead(imagefile))
             ' The photo fills the full width and keeps its aspect ratio. A width of 765 and a 400
             ' x 300 picture give 573.75, stored as 574.
             imagelen = r.Width * imagepic.Height / imagepic.Width

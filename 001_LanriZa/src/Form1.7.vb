@@ -155,7 +155,7 @@ Partial Public Class Form1
         End If
 
         If Not sel Is Nothing AndAlso sel.Item("certASERCOM") = True Then
-            ASERCOM_pic.Image = System.Drawing.Image.FromFile(ProgDir & "\pic\ASERCOM.jpg")
+            ASERCOM_pic.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(ProgDir & "\pic\ASERCOM.jpg"))
         End If
 
     End Sub

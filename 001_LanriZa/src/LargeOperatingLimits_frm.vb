@@ -128,7 +128,7 @@ Public Class LargeOperatingLimits_frm
                 rect1.Y = rec.Y + 1
                 rect1.Width = rec.Width / 2
                 rect1.Height = dy / 2
-                .DrawImage(Image.FromFile(ProgDir & "\pic\TALRIFEN INNOVATION print.bmp"), rect1)
+                .DrawImage(Image.FromStream(IO.File.OpenRead(ProgDir & "\pic\TALRIFEN INNOVATION print.bmp")), rect1)
 
                 'draw options
                 Dim regx As Integer = rec.X + 52 * rec.Width / 100

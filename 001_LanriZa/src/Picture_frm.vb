@@ -17,6 +17,6 @@ Public Class Picture_frm
             filename += ".bmp"
         End If
         Me.Text = comprname
-        Picture_Box.Image = Image.FromFile(filename)
+        Picture_Box.Image = Image.FromStream(IO.File.OpenRead(filename))
     End Sub
 End Class

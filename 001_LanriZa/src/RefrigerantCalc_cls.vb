@@ -30,7 +30,7 @@ Public Class RefrigerantCalc_cls
     ''' modifier marshals strings as ANSI, so characters outside the system code page do not survive
     ''' the round trip.
     ''' </summary>
-    Private Declare Sub SetRNumberPas Lib "RefrigXL" (ByRef ANum As String)
+    Private Declare Sub SetRNumberPas Lib "RefrigXL" (ByVal ANum As String)
     Private Declare Sub GetRNumberPas Lib "RefrigXL" (ByRef ANum As String)
     ''' <summary>
     ''' Long is 64-bit in VB.NET, so every Long parameter and return value in these declarations
@@ -219,8 +219,8 @@ Public Class RefrigerantCalc_cls
 
     ''' <summary>
     ''' ANum has no declared type, so it is Object and is converted to String on the assignment
-    ''' below; a number is passed as its string form. The function returns the string as the library
-    ''' left it after the call, which may differ from ANum.
+    ''' below; a number is passed as its string form. The string goes to the library by value, so
+    ''' the function returns it as it was passed.
     ''' </summary>
     Public Function SetRNumber(ByVal ANum) As String
 

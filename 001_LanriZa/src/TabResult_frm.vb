@@ -419,9 +419,9 @@ Public Class TabResult_frm
             rectImage.Y = drawRect.Y + 1
             rectImage.Width = drawRect.Width / 2
             rectImage.Height = heightimage / 2
-            ' The file is loaded on every page. If it is missing, Image.FromFile throws and the
+            ' The file is loaded on every page. If it is missing, File.OpenRead throws and the
             ' exception leaves PrintDocument.Print.
-            .DrawImage(Image.FromFile(ProgDir & "\pic\TALRIFEN INNOVATION print.bmp"), rectImage)
+            .DrawImage(Image.FromStream(IO.File.OpenRead(ProgDir & "\pic\TALRIFEN INNOVATION print.bmp")), rectImage)
 
             'WRITE titles
             linefeed = drawRect.Y + rectImage.Height + drawRect.Height / 50
@@ -700,7 +700,7 @@ Public Class TabResult_frm
             rectImage.Y = drawRect.Y + 1
             rectImage.Width = drawRect.Width / 2
             rectImage.Height = heightimage / 2
-            .DrawImage(Image.FromFile(ProgDir & "\pic\TALRIFEN INNOVATION print.bmp"), rectImage)
+            .DrawImage(Image.FromStream(IO.File.OpenRead(ProgDir & "\pic\TALRIFEN INNOVATION print.bmp")), rectImage)
 
             'WRITE titles
             linefeed = drawRect.Y + rectImage.Height + drawRect.Height / 50
