@@ -132,6 +132,16 @@ Module Harness
                           End Sub, Function(f) f.GetType().Name = "MessageBoxForm")
     End Sub
 
+    ''' <summary>
+    ''' Answers the next file dialog with that file and its Open or Save button.
+    ''' </summary>
+    Sub OnFileDialog(ByVal file As String, ByVal button As String)
+        OnDialog(Of Form)(Sub(dialog)
+                              FindControl(Of ComboBox)(dialog, Function(c) c.DropDownStyle = ComboBoxStyle.DropDown AndAlso c.GetType() Is GetType(ComboBox)).Text = file
+                              Click(dialog, button)
+                          End Sub, Function(f) f.GetType().Name = "DialogForm")
+    End Sub
+
     Function MessageBoxText(ByVal box As Form) As String
         Dim field As Reflection.FieldInfo = box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         Return If(field Is Nothing, box.Text, CStr(field.GetValue(box)))

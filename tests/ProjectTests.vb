@@ -1,0 +1,43 @@
+Public Class ProjectTests
+
+    <Fact>
+    Public Sub SaveAsWritesAProjectFromTheTemplateThatOpenReadsBack()
+        OnUI(Sub()
+                 Dim main As Form1 = StartProgram()
+                 TypeInto(main.Customer_text, "Frigo Srl")
+                 main.CalculationMode_combo.SelectedIndex = CalculationModeItems.SingleCalc
+                 TypeInto(main.EvapTemp_text, "-5")
+                 Dim file As String = Path.Combine(CurDir(), "job.dca")
+                 OnFileDialog(file, "Save")
+                 main.IDM_FILE_SAVEAS.PerformClick()
+                 Assert.True(IO.File.Exists(file))
+                 Assert.Equal("LanriZa - " & file, main.Text)
+
+                 main.IDM_FILE_NEW.PerformClick()
+                 Assert.Equal("", main.Customer_text.Text)
+                 Assert.Equal("0", main.EvapTemp_text.Text)
+
+                 OnFileDialog(file, "Open")
+                 main.IDM_FILE_OPEN.PerformClick()
+                 Assert.Equal("Frigo Srl", main.Customer_text.Text)
+                 Assert.Equal("-5", main.EvapTemp_text.Text)
+                 Assert.Equal(CalculationModeItems.SingleCalc, main.CalculationMode_combo.SelectedIndex)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LanguageMenuSwitchesTheTextsAndKeepsThemForTheNextStart()
+        OnUI(Sub()
+                 Dim main As Form1 = StartProgram()
+                 main.IDM_QUESTION.MenuItems.Cast(Of MenuItem).Single(Function(m) m.Text = "Italiano").PerformClick()
+                 Assert.Equal("Calcola", main.Calculate_but.Text)
+                 Assert.Equal("Selezione", main.CalculationMode_combo.Text)
+                 main.Dispose()
+
+                 main = StartProgram(True)
+                 Assert.Equal("Calcola", main.Calculate_but.Text)
+                 Assert.Equal("Lingua", main.IDM_QUESTION.Text)
+             End Sub)
+    End Sub
+
+End Class
