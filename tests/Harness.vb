@@ -10,6 +10,7 @@ Imports System.Threading
 Module Harness
 
     Private ReadOnly work As New Concurrent.BlockingCollection(Of Action)
+    Private ReadOnly waiting As New List(Of Windows.Forms.Timer)
     Private uiThread As Thread
 
     ''' <summary>
@@ -36,6 +37,10 @@ Module Harness
                          Catch ex As Exception
                              failure = ExceptionDispatchInfo.Capture(ex)
                          Finally
+                             For Each timer As Windows.Forms.Timer In waiting
+                                 timer.Dispose()
+                             Next
+                             waiting.Clear()
                              For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
                                  f.Dispose()
                              Next
@@ -116,9 +121,9 @@ Module Harness
                                    Dim dialog As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible AndAlso Not before.Contains(f) AndAlso (match Is Nothing OrElse match(f)))
                                    If dialog Is Nothing Then Exit Sub
                                    timer.Stop()
-                                   timer.Dispose()
                                    answer(dialog)
                                End Sub
+        waiting.Add(timer)
         timer.Start()
     End Sub
 
