@@ -26,6 +26,28 @@ Public Class ProjectTests
     End Sub
 
     <Fact>
+    Public Sub SaveWritesToTheProjectFileAndExitAsksToSaveChanges()
+        OnUI(Sub()
+                 Dim main As Form1 = StartProgram()
+                 Dim file As String = Path.Combine(CurDir(), "job.dca")
+                 OnFileDialog(file, "Save")
+                 main.IDM_FILE_SAVEAS.PerformClick()
+                 TypeInto(main.Customer_text, "Frigo Spa")
+                 main.IDM_FILE_SAVE.PerformClick()
+                 Dim saved As New SelbeDor.dbProjectFile_cls
+                 saved.ReadFromFile(file, "project")
+                 Assert.Equal("Frigo Spa", saved.GetColumn("pcode", "CUSTOMER")("pstr"))
+
+                 TypeInto(main.Customer_text, "Frigo Srl")
+                 Dim question As String = Nothing
+                 OnMessageBox("No", Sub(text) question = text)
+                 main.IDM_FILE_EXIT.PerformClick()
+                 Assert.Equal("Save changes ?", question)
+                 Assert.True(main.IsDisposed)
+             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub LanguageMenuSwitchesTheTextsAndKeepsThemForTheNextStart()
         OnUI(Sub()
                  Dim main As Form1 = StartProgram()
