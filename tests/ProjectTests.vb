@@ -5,8 +5,8 @@ Public Class ProjectTests
         OnUI(Sub()
                  Dim main As Form1 = StartProgram()
                  TypeInto(main.Customer_text, "Frigo Srl")
-                 main.CalculationMode_combo.SelectedIndex = CalculationModeItems.SingleCalc
                  TypeInto(main.EvapTemp_text, "-5")
+                 main.StandardOP_check.CheckState = CheckState.Unchecked
                  Dim file As String = Path.Combine(CurDir(), "job.dca")
                  OnFileDialog(file, "Save")
                  main.IDM_FILE_SAVEAS.PerformClick()
@@ -16,12 +16,14 @@ Public Class ProjectTests
                  main.IDM_FILE_NEW.PerformClick()
                  Assert.Equal("", main.Customer_text.Text)
                  Assert.Equal("0", main.EvapTemp_text.Text)
+                 Assert.False(main.dT3_text.Enabled)
 
                  OnFileDialog(file, "Open")
                  main.IDM_FILE_OPEN.PerformClick()
                  Assert.Equal("Frigo Srl", main.Customer_text.Text)
                  Assert.Equal("-5", main.EvapTemp_text.Text)
-                 Assert.Equal(CalculationModeItems.SingleCalc, main.CalculationMode_combo.SelectedIndex)
+                 Assert.False(main.StandardOP_check.Checked)
+                 Assert.True(main.dT3_text.Enabled)
              End Sub)
     End Sub
 

@@ -278,9 +278,10 @@ Partial Public Class Form1
 
     ''' <summary>
     ''' GetAllData runs first so that Project.StandardOp holds the new checkbox state before the
-    ''' fields are switched.
+    ''' fields are switched. Mono raises CheckStateChanged only for a click, CheckedChanged also
+    ''' when SetData sets Checked, as Windows raises both.
     ''' </summary>
-    Private Sub StandardOP_check_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles StandardOP_check.CheckStateChanged
+    Private Sub StandardOP_check_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles StandardOP_check.CheckedChanged
         'abilitare o diabilitare input data secondo modalità
         GetAllData()
         StandardOpModeFieldActivate()
