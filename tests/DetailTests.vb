@@ -9,10 +9,6 @@ Public Class DetailTests
         Return main
     End Function
 
-    Private Shared Sub DoubleClick(ByVal control As Control)
-        GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(control, {EventArgs.Empty})
-    End Sub
-
     <Fact>
     Public Sub SelectingAResultFillsTheDetailsDrawsTheLimitsAndShowsTheLogoOfACertifiedCompressor()
         OnUI(Sub()

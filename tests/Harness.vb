@@ -169,6 +169,10 @@ Module Harness
         Return Nothing
     End Function
 
+    Sub DoubleClick(ByVal control As Control)
+        GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(control, {EventArgs.Empty})
+    End Sub
+
     ''' <summary>
     ''' Types a value into a box as a user would: the text, then leaving the box.
     ''' </summary>

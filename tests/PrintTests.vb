@@ -67,7 +67,7 @@ Public Class PrintTests
                                                            pages = PrintPages(dialog, "PrintOperatingLimits")
                                                            dialog.Close()
                                                        End Sub)
-                 GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(main.OperatingLimits_pic, {EventArgs.Empty})
+                 DoubleClick(main.OperatingLimits_pic)
                  Assert.Equal(1, pages.Count)
                  Assert.InRange(Ink(pages(0)), 0.01, 0.5)
                  Assert.InRange(Ink(pages(0), AddressOf Red), 0.001, 0.1)
