@@ -12,7 +12,6 @@ Partial Public Class Form1
         Dim rw As DataRow
         Dim rws() As DataRow
         Dim r, rect1, rec2 As Rectangle
-        Dim s() As String = New String(2) {}
         Dim x() As Integer = New Integer(2) {}
         Dim ypos, lineheigth As Integer
         Dim pfontbase, pfont12, pfont18 As Drawing.Font
