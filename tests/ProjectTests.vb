@@ -4,6 +4,10 @@ Public Class ProjectTests
     Public Sub SaveAsWritesAProjectFromTheTemplateThatOpenReadsBack()
         OnUI(Sub()
                  Dim main As Form1 = StartProgram()
+                 main.CalculationMode_combo.SelectedIndex = CalculationModeItems.SingleCalc
+                 main.Refrigerant_combo.SelectedItem = "R134A"
+                 main.Compressor_combo.SelectedItem = "TK20"
+                 main.Power_combo.SelectedIndex = 1
                  TypeInto(main.Customer_text, "Frigo Srl")
                  TypeInto(main.EvapTemp_text, "-5")
                  main.StandardOP_check.CheckState = CheckState.Unchecked
@@ -17,6 +21,7 @@ Public Class ProjectTests
                  Assert.Equal("", main.Customer_text.Text)
                  Assert.Equal("0", main.EvapTemp_text.Text)
                  Assert.False(main.dT3_text.Enabled)
+                 main.Refrigerant_combo.SelectedItem = "R404A"
 
                  OnFileDialog(file, "Open")
                  main.IDM_FILE_OPEN.PerformClick()
@@ -24,6 +29,15 @@ Public Class ProjectTests
                  Assert.Equal("-5", main.EvapTemp_text.Text)
                  Assert.False(main.StandardOP_check.Checked)
                  Assert.True(main.dT3_text.Enabled)
+                 Assert.Equal({"R134A", "TK", "TK20", "220-240 V / 3 / 50 Hz"}, {main.Refrigerant_combo.Text, main.CompressorGroup_combo.Text, main.Compressor_combo.Text, main.Power_combo.Text})
+                 With GlobalData_mod.Project
+                     Assert.Equal({"R134A", "TK", "TK20", "1", "-5"}, {.Ref, .CompressorGroup, .Compressor, CStr(.PowerSupply), CStr(.TE)})
+                 End With
+                 ' a Save straight after writes the same values back
+                 main.IDM_FILE_SAVE.PerformClick()
+                 Dim saved As New SelbeDor.dbProjectFile_cls
+                 saved.ReadFromFile(file, "project")
+                 Assert.Equal({"1", "R134A", "TK20", "TK", "-5", "1", "False"}, {"MODE", "REF", "COMPRESSOR", "COMPRESSORGROUP", "TE", "POWERSUPPLY", "STDCALC"}.Select(Function(c) CStr(saved.GetColumn("pcode", c)("pstr"))))
              End Sub)
     End Sub
 

@@ -267,8 +267,9 @@ Partial Public Class Form1
             SelectionRange_box.Text = FormatNumber(.QErange, 2, UnitTypes.none, UnitIsSI)
 
             CalculationMode_combo.SelectedIndex = .CalcMode
-            StandardOP_check.Checked = Project.StandardOp
+            ' The power supply is set first, as a change of the check box reads every field back.
             Power_combo.SelectedIndex = .PowerSupply
+            StandardOP_check.Checked = Project.StandardOp
         End With
     End Sub
 
@@ -570,6 +571,15 @@ Partial Public Class Form1
         ' Rows from a previously opened file are removed so they are not mixed with the new ones.
         ProjectFile.locitems.Rows.Clear()
         ProjectFile.ReadFromFile(CurFile, "project")
+        ' The mode, refrigerant and group are chosen before the values are taken, as a new
+        ' refrigerant resets the operating values and a new group the compressor.
+        For Each row As DataRow In ProjectFile.locitems.Rows
+            Select Case row("pcode").ToString
+                Case "MODE" : CalculationMode_combo.SelectedIndex = CInt(row("pstr"))
+                Case "REF" : Refrigerant_combo.SelectedItem = row("pstr").ToString
+                Case "COMPRESSORGROUP" : CompressorGroup_combo.SelectedItem = row("pstr").ToString
+            End Select
+        Next
         Dim code, str As String
         With Project
             For Each row As DataRow In ProjectFile.locitems.Rows
@@ -620,6 +630,7 @@ Partial Public Class Form1
         End With
         ' The controls are refreshed only after every code has been read, so modes and values are
         ' shown together.
+        Compressor_combo.SelectedItem = Project.Compressor
         SetData()
         SetProgramTitle()
     End Sub
