@@ -75,6 +75,17 @@ Public Class ProjectTests
                  main = StartProgram(True)
                  Assert.Equal("Calcola", main.Calculate_but.Text)
                  Assert.Equal("Lingua", main.IDM_QUESTION.Text)
+
+                 ' Options shows the menu's choice and switches back to the other language
+                 Dim shown As String = Nothing
+                 OnDialog(Of Options_frm)(Sub(dialog)
+                                              shown = dialog.ProgramLanguage_combo.Text
+                                              dialog.ProgramLanguage_combo.SelectedItem = "English"
+                                              dialog.OK_But.PerformClick()
+                                          End Sub)
+                 main.IDM_TOOLS_OPTIONS.PerformClick()
+                 Assert.Equal("Italiano", shown)
+                 Assert.Equal("Calculate", main.Calculate_but.Text)
              End Sub)
     End Sub
 

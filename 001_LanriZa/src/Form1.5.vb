@@ -115,6 +115,7 @@ Partial Public Class Form1
 
                 ' Set new language
                 ProgOptions.ProgramLangauge_string = itm.item("kolonne")
+                ProgOptions.ProgramLanguage = CInt(itm.item("id"))
 
                 ' Save language
                 SaveOptions()
