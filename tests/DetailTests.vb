@@ -25,6 +25,14 @@ Public Class DetailTests
                  Assert.Equal(4, limits.Length)
                  Assert.All(limits, Sub(r) Assert.Equal("TK10", r("compr")))
                  Assert.Equal({"A01", "A02", "V01", "V03", "V02", "N01", "N02"}, main.optionlist.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("code"))))
+
+                 ' the logo goes with a compressor without the certificate, and with a calculation that finds nothing
+                 main.Result_tree.SelectedNode = main.Result_tree.Nodes(2)
+                 Assert.Null(main.ASERCOM_pic.Image)
+                 main.Result_tree.SelectedNode = main.Result_tree.Nodes(0)
+                 TypeInto(main.SelectionCapacity_box, "500")
+                 main.Calculate_but.PerformClick()
+                 Assert.Null(main.ASERCOM_pic.Image)
              End Sub)
     End Sub
 

@@ -146,7 +146,7 @@ Partial Public Class Form1
         Next
         ' The logo area is cleared on every selection. The image is loaded only when the found
         ' compressor has certASERCOM set.
-        ASERCOM_pic.CreateGraphics().Clear(Color.White)
+        ASERCOM_pic.Image = Nothing
         If Not sel Is Nothing Then
             ' The area code starts empty for each selection before the limit check.
             code = ""
@@ -164,7 +164,7 @@ Partial Public Class Form1
         Result_tree.Nodes.Clear()
         ActCalcResult = Nothing
         Detail_grid.DataSource = Nothing
-        ASERCOM_pic.CreateGraphics().Clear(Color.White)
+        ASERCOM_pic.Image = Nothing
     End Sub
 
     ''' <summary>
