@@ -53,6 +53,21 @@ Public Class PrintTests
                  Assert.InRange(Ink(pages(0)), 0.01, 0.5)
                  Assert.InRange(Ink(pages(0), AddressOf Red), 0.0005, 0.1)
                  Assert.InRange(Ink(pages(1)), 0.002, 0.5)
+
+                 ' after a calculation that finds nothing, File > Print does nothing
+                 main.CalculationMode_combo.SelectedIndex = CalculationModeItems.Selection
+                 main.Calculate_but.PerformClick()
+                 main.Result_tree.SelectedNode = main.Result_tree.Nodes(0).Nodes(0)
+                 TypeInto(main.SelectionCapacity_box, "500")
+                 main.Calculate_but.PerformClick()
+                 Dim opened As New List(Of String)
+                 OnDialog(Of Form)(Sub(dialog)
+                                       opened.Add(dialog.GetType().Name)
+                                       dialog.Close()
+                                   End Sub)
+                 main.IDM_FILE_PRINT.PerformClick()
+                 Pump(300)
+                 Assert.Empty(opened)
              End Sub)
     End Sub
 

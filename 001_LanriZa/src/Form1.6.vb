@@ -346,6 +346,8 @@ nopic:
         ' grid.
         ClearCalcResult()
         Result_tree.Nodes.Clear()
+        ' Mono keeps a removed child node as the selected node; File > Print tests for Nothing.
+        Result_tree.SelectedNode = Nothing
         Detail_grid.DataSource = Nothing
 
         If Not Calculate_CheckInput() Then
