@@ -68,6 +68,20 @@ Public Class PrintTests
                  main.IDM_FILE_PRINT.PerformClick()
                  Pump(300)
                  Assert.Empty(opened)
+
+                 ' a changed value clears the result, and File > Print does nothing until the next Calculate
+                 TypeInto(main.SelectionCapacity_box, "4")
+                 main.Calculate_but.PerformClick()
+                 main.Result_tree.SelectedNode = main.Result_tree.Nodes(0).Nodes(0)
+                 TypeInto(main.EvapTemp_text, "-12")
+                 main.IDM_FILE_PRINT.PerformClick()
+                 Pump(300)
+                 Assert.Empty(opened)
+                 main.Calculate_but.PerformClick()
+                 main.Result_tree.SelectedNode = main.Result_tree.Nodes(0).Nodes(0)
+                 main.IDM_FILE_PRINT.PerformClick()
+                 Pump(300)
+                 Assert.NotEmpty(opened)
              End Sub)
     End Sub
 

@@ -162,6 +162,7 @@ Partial Public Class Form1
 
     Private Sub ClearResultFields()
         Result_tree.Nodes.Clear()
+        Result_tree.SelectedNode = Nothing
         ActCalcResult = Nothing
         Detail_grid.DataSource = Nothing
         ASERCOM_pic.Image = Nothing
