@@ -32,4 +32,19 @@ Public Class DataBaseTableTests
         Assert.False(IO.File.Exists(file))
     End Sub
 
+    <Fact>
+    Public Sub AWriteThatFailsPartWayLeavesTheFileAsItWas()
+        Dim file As String = Path.Combine(NewDataFolder(), "cplb", "compressor_hfc_hcfc.cdb")
+        Dim compressors As New SelbeDor.dbCompressor_cls
+        compressors.ReadFromFile(file, "Compressor")
+        Dim count As Integer = compressors.Item.Count
+        ' the second row's coefficient is no number, so its insert fails after the first row's
+        compressors.Item(1)("WR0") = "n/a"
+        Assert.ThrowsAny(Of Exception)(Sub() compressors.WriteToFile(file, "Compressor"))
+
+        Dim again As New SelbeDor.dbCompressor_cls
+        again.ReadFromFile(file, "Compressor")
+        Assert.Equal(count, again.Item.Count)
+    End Sub
+
 End Class

@@ -28,10 +28,10 @@ Public Class DataBaseTable
         ' of locitems, each with a "typ" letter.
         Dim typ As String = datatyps.Rows(j).Item("typ")
         Dim rows As DataRow()
-        ' Only "S" columns get quotes in the filter; every other type puts colvalue in as it
-        ' stands.
+        ' Only "S" columns get quotes in the filter, with quotes in colvalue doubled; every other
+        ' type puts colvalue in as it stands.
         If typ = "S" Then
-            rows = Me.locitems.Select(colname & " = '" & colvalue & "'")
+            rows = Me.locitems.Select(colname & " = '" & colvalue.Replace("'", "''") & "'")
         Else
             rows = Me.locitems.Select(colname & " = " & colvalue)
         End If
@@ -81,7 +81,7 @@ Public Class DataBaseTable
     Public Sub ReadFromFile(ByVal filename As String, ByVal tablename As String)
 
         Dim cn As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & filename)
-        Dim dr As OleDbDataReader
+        Dim dr As OleDbDataReader = Nothing
         Dim s As String
         Dim i As Integer
         Dim newrow As String()
@@ -99,35 +99,39 @@ Public Class DataBaseTable
         s &= " FROM " & tablename
         command.CommandText = s
         cn.Open()
-        command.Connection = cn
-        Me.locitems.Rows.Clear()
-        dr = command.ExecuteReader()
-        Do While dr.Read()
-            For i = 0 To Me.locitems.Columns.Count - 1
-                Try
-                    ' A value that cannot be stored as a string, such as a database null,
-                    ' falls back to a default for its type letter. A letter not listed keeps
-                    ' the previous row's value in this slot.
-                    newrow(i) = dr(i)
-                Catch e As Exception
-                    Select Case Me.datatyps.Rows(i).Item("typ")
-                        Case "I"
-                            newrow(i) = 0
-                        Case "S"
-                            newrow(i) = ""
-                        Case "D"
-                            newrow(i) = 0.0
-                        Case "B"
-                            newrow(i) = False
-                    End Select
+        Try
+            command.Connection = cn
+            Me.locitems.Rows.Clear()
+            dr = command.ExecuteReader()
+            Do While dr.Read()
+                For i = 0 To Me.locitems.Columns.Count - 1
+                    Try
+                        ' A value that cannot be stored as a string, such as a database null,
+                        ' falls back to a default for its type letter. A letter not listed keeps
+                        ' the previous row's value in this slot.
+                        newrow(i) = dr(i)
+                    Catch e As Exception
+                        Select Case Me.datatyps.Rows(i).Item("typ")
+                            Case "I"
+                                newrow(i) = 0
+                            Case "S"
+                                newrow(i) = ""
+                            Case "D"
+                                newrow(i) = 0.0
+                            Case "B"
+                                newrow(i) = False
+                        End Select
 
-                End Try
-            Next
-            Me.locitems.Rows.Add(DirectCast(newrow, Object()))
-        Loop
-        dr.Close()
-        command.Dispose()
-        cn.Close()
+                    End Try
+                Next
+                Me.locitems.Rows.Add(DirectCast(newrow, Object()))
+            Loop
+        Finally
+            ' The file is released even when the select or a row fails.
+            If dr IsNot Nothing Then dr.Close()
+            command.Dispose()
+            cn.Close()
+        End Try
     End Sub
 
     Public Sub WriteToFile(ByVal filename As String, ByVal tablename As String)
@@ -140,45 +144,56 @@ Public Class DataBaseTable
         Dim j As Integer
         Dim s1 As System.Data.OleDb.OleDbCommand = New System.Data.OleDb.OleDbCommand
 
-        ' The file's table is emptied first and then refilled from memory. INSERT has no
-        ' column list, so the column order must match the file's table.
+        ' The file's table is emptied first and then refilled from memory, in one transaction, so
+        ' a failed insert leaves the table as it was. INSERT has no column list, so the column
+        ' order must match the file's table.
         sql = "DELETE FROM " & tablename
         sql1 = "INSERT INTO " & tablename & " VALUES ("
 
         providerString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & filename
         cn = New OleDbConnection(providerString)
         cn.Open()
-        command.Connection = cn
-        command.CommandText = sql
-        reader = command.ExecuteReader()
-        reader.Close()
-        command.Dispose()
-        For Each row In Me.locitems.Rows
-            H = sql1
-            s1.Parameters.Clear()
-            For j = 0 To Me.locitems.Columns.Count - 1
-                ' OLE DB binds "?" by position, so parameters must be added in column order.
-                ' The "@p" names do not matter.
-                H &= "?, "
-                Select Case datatyps.Rows(j).Item("typ").ToString
-                    Case "S"
-                        s1.Parameters.AddWithValue("@p" & j.ToString, row(j).ToString)
-                    Case "D"
-                        s1.Parameters.AddWithValue("@p" & j.ToString, CDbl(row(j)))
-                    Case Else
-                        s1.Parameters.AddWithValue("@p" & j.ToString, row(j))
-                End Select
-            Next
-
-            H = H.Substring(0, H.Length - 2)
-            H &= ")"
-            s1.CommandText = H
-            s1.Connection = cn
-            reader = s1.ExecuteReader()
-            s1.Dispose()
+        Dim transaction As OleDbTransaction = cn.BeginTransaction()
+        Try
+            command.Connection = cn
+            command.Transaction = transaction
+            command.CommandText = sql
+            reader = command.ExecuteReader()
             reader.Close()
-        Next
-        cn.Close()
+            command.Dispose()
+            For Each row In Me.locitems.Rows
+                H = sql1
+                s1.Parameters.Clear()
+                For j = 0 To Me.locitems.Columns.Count - 1
+                    ' OLE DB binds "?" by position, so parameters must be added in column order.
+                    ' The "@p" names do not matter.
+                    H &= "?, "
+                    Select Case datatyps.Rows(j).Item("typ").ToString
+                        Case "S"
+                            s1.Parameters.AddWithValue("@p" & j.ToString, row(j).ToString)
+                        Case "D"
+                            s1.Parameters.AddWithValue("@p" & j.ToString, CDbl(row(j)))
+                        Case Else
+                            s1.Parameters.AddWithValue("@p" & j.ToString, row(j))
+                    End Select
+                Next
+
+                H = H.Substring(0, H.Length - 2)
+                H &= ")"
+                s1.CommandText = H
+                s1.Connection = cn
+                s1.Transaction = transaction
+                reader = s1.ExecuteReader()
+                s1.Dispose()
+                reader.Close()
+            Next
+            transaction.Commit()
+        Catch
+            transaction.Rollback()
+            Throw
+        Finally
+            cn.Close()
+        End Try
     End Sub
 
 End Class

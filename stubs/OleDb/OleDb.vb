@@ -34,6 +34,26 @@ Namespace Global.System.Data.OleDb
         Public Sub Close()
             Sqlite.Close()
         End Sub
+
+        Public Function BeginTransaction() As OleDbTransaction
+            Return New OleDbTransaction(Sqlite.BeginTransaction())
+        End Function
+    End Class
+
+    Friend Class OleDbTransaction
+        Friend ReadOnly Sqlite As SqliteTransaction
+
+        Friend Sub New(ByVal transaction As SqliteTransaction)
+            Sqlite = transaction
+        End Sub
+
+        Public Sub Commit()
+            Sqlite.Commit()
+        End Sub
+
+        Public Sub Rollback()
+            Sqlite.Rollback()
+        End Sub
     End Class
 
     Friend Class OleDbParameterCollection
@@ -52,10 +72,12 @@ Namespace Global.System.Data.OleDb
 
         Public CommandText As String
         Public Connection As OleDbConnection
+        Public Transaction As OleDbTransaction
         Public ReadOnly Parameters As New OleDbParameterCollection
 
         Public Function ExecuteReader() As OleDbDataReader
             Dim command As New SqliteCommand(CommandText, Connection.Sqlite)
+            If Transaction IsNot Nothing Then command.Transaction = Transaction.Sqlite
             For Each value As Object In Parameters
                 command.Parameters.AddWithValue(Nothing, value)
             Next
