@@ -52,6 +52,15 @@ Public Class LibraryTests
     End Sub
 
     <Fact>
+    Public Sub GetLanguageReadsAnotherLanguageOnALaterCall()
+        Dim file As String = Path.Combine(NewDataFolder(), "language.dcl")
+        Dim texts As New SelbeDor.dbLanguageTexts_cls
+        texts.GetLanguage("English", file)
+        texts.GetLanguage("Italiano", file)
+        Assert.Equal("Calcola", texts.GetColumn("textcode", "CALCULATE")(2))
+    End Sub
+
+    <Fact>
     Public Sub TheNameListsKeepEachNameOnce()
         Dim refrigerants As New SelbeDor.dbRefrigerantList_cls
         Dim groups As New SelbeDor.dbCompressorGroupList_cls

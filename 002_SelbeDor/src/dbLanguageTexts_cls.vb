@@ -4,7 +4,7 @@ Public Class dbLanguageTexts_cls
 
     ''' <summary>
     ''' Rebuilds the layout with the third column named after LanguageName, then reads "Texts" from
-    ''' filename into it. Each call replaces the previous columns.
+    ''' filename into it. Each call replaces the previous columns and type codes.
     ''' </summary>
     Public Sub GetLanguage(ByVal LanguageName As String, ByVal filename As String)
         With locitems
@@ -12,7 +12,7 @@ Public Class dbLanguageTexts_cls
         End With
 
         Item = locitems.Rows
-        With datatyps.Columns : .Clear() : .Add("typ") : End With
+        With datatyps : .Rows.Clear() : .Columns.Clear() : .Columns.Add("typ") : End With
         With datatyps.Rows : .Add(New Object() {"I"}) : .Add(New Object() {"S"}) : .Add(New Object() {"S"}) : End With
         ReadFromFile(filename, "Texts")
 
