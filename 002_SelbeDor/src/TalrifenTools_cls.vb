@@ -493,6 +493,7 @@ Public Class TalrifenTools_cls
                         If check Then
                             Dim ixf As Integer = xmin2 + (minte - TEclim_min) * xunit
                             Dim iyf As Integer = ymax2 - (minco - TClim_min) * yunit
+                            oppensp(id - 1).DashStyle = oppensp_style(id - 1)
                             Grphcs.DrawLine(oppensp(id - 1), xo, yo, ixf, iyf)
                         End If
 
@@ -515,6 +516,7 @@ Public Class TalrifenTools_cls
                         If check Then
                             Dim ixf As Integer = xmin2 + (minte - TEclim_min) * xunit
                             Dim iyf As Integer = ymax2 - (minco - TClim_min) * yunit
+                            oppensp(id - 1).DashStyle = oppensp_style(id - 1)
                             Grphcs.DrawLine(oppensp(id - 1), ixf, iyf, xf, yf)
                         End If
                     End If
@@ -588,6 +590,7 @@ Public Class TalrifenTools_cls
             .DrawString(description, pointstrfont, CType(brush2, System.Drawing.Brush), rect3)
 
         End With ' release graphics
+        pointstrfont.Dispose() : brush2.Dispose() : pen1.Dispose()
         Return alto
     End Function
 
@@ -624,13 +627,14 @@ Public Class TalrifenTools_cls
             rect3.X = rect.X + 1.5 * rect.Height
             rect3.Y = rect.Y
             rect3.Width = rect.Width - 1.5 * rect.Height
-            ' The returned height is measured with the text wrapped to rect3's width.
+            ' The text is drawn wrapped to rect3's width, and that height is returned.
             rect3.Height = Grphcs.MeasureString(txt, pointstrfont, rect3.Width).Height
-            .DrawString(txt, pointstrfont, Brushes.Black, x1, y1)
+            .DrawString(txt, pointstrfont, Brushes.Black, rect3)
 
             alto = rect3.Height
             ' lock and release graphics
         End With ' release graphics
+        pointstrfont.Dispose()
         Return alto
 
     End Function
