@@ -521,7 +521,7 @@ Partial Public Class Form1
         ip1 = CalculateCurrent(comp, P1, Project.PowerSupply)
         ip2 = CalculateCurrent(comp, P, Project.PowerSupply)
 
-        QE2_k = QE + P
+        QE2_k = QE_k + P
         COP = QE / P
 
         'Verifico i limiti solo in modalità selezione, tranne che per compressore SCC dove esegue sempre il calcolo
