@@ -173,6 +173,7 @@ Public Class TabResult_frm
 
             For ic As Integer = 1 To LocalResult.Columns.Count - 1
                 TC = TCmin + (ic - 1) * 5
+                rowQE(ic) = "" : rowP(ic) = "" : rowQEk(ic) = "" : rowI(ic) = "" : rowG(ic) = ""
                 ' Each cell scans all of CalcResult. A cell matches only when TE and TC equal the
                 ' grid values exactly, so points off the 5-degree grid never appear.
                 For Each rowResult As Object In CalcResult.Rows
@@ -280,6 +281,8 @@ Public Class TabResult_frm
 
             For ic As Integer = 1 To LocalResult.Columns.Count - 1
                 TC = TCmin + (ic - 1) * 5
+                ' A point without a result stays blank.
+                row(ic) = ""
                 For Each rowResult As DataRow In CalcResult.Rows
                     If TE = CType(rowResult.Item("TE"), Double) And TC = CType(rowResult.Item("TC"), Double) Then
                         If Not CType(rowResult.Item("OplimitOK"), Boolean) Then
