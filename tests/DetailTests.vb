@@ -83,18 +83,34 @@ Public Class DetailTests
                  Dim main As Form1 = StartProgram()
                  main.CalculationMode_combo.SelectedIndex = CalculationModeItems.SingleCalc
                  main.Calculate_but.PerformClick()
+                 ' repaints of the small diagram each redraw it once
+                 For repaint As Integer = 1 To 3
+                     main.OperatingLimits_pic.Refresh()
+                     Pump(100)
+                 Next
+                 Dim paintdelay As Windows.Forms.Timer = CType(GetType(Form1).GetField("paintdelay", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(main), Windows.Forms.Timer)
+                 Dim tick As EventHandler = CType(GetType(Windows.Forms.Timer).GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).First(Function(f) f.FieldType Is GetType(EventHandler)).GetValue(paintdelay), EventHandler)
+                 Assert.Single(tick.GetInvocationList())
+
                  Dim title As String = Nothing
                  Dim points As Integer
+                 Dim redrawn As Boolean
                  OnDialog(Of LargeOperatingLimits_frm)(Sub(dialog)
                                                            PumpUntil(Function() dialog.Text <> "Operating limits")
                                                            title = dialog.Text
                                                            points = dialog.points.Length + dialog.pointssp.Length
+                                                           ' a repaint, as after the window was covered, draws the diagram again
+                                                           dialog.Text = ""
+                                                           dialog.OperatingLimits_pic.Refresh()
+                                                           Pump(800)
+                                                           redrawn = dialog.Text = title
                                                            dialog.Close()
                                                        End Sub)
                  DoubleClick(main.OperatingLimits_pic)
                  Assert.Equal("Operating limits TK10, R404A", title)
                  ' four limit rows and the five points of the two special lines of group TK
                  Assert.Equal(9, points)
+                 Assert.True(redrawn)
              End Sub)
     End Sub
 

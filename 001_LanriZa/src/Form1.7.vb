@@ -384,11 +384,13 @@ Partial Public Class Form1
 
         paintdelay.Interval = 50
         AddHandler paintdelay.Tick, AddressOf Repaint
+        ' The handler is taken off first, so the timer holds it once and each tick redraws once.
+        RemoveHandler paintdelay.Tick, AddressOf Repaint
         paintdelay.Start()
 
     End Sub
 
-    Private Sub Repaint()
+    Private Sub Repaint(ByVal sender As Object, ByVal e As System.EventArgs)
         ' The timer is stopped first so one start produces one redraw.
         paintdelay.Stop()
         PaintCurrentOperatingLimitsDiagram()

@@ -17,8 +17,20 @@ Public Class LargeOperatingLimits_frm
 
     End Sub
 
+    ''' <summary>
+    ''' The pictures are drawn through CreateGraphics, which a repaint erases, so each repaint
+    ''' starts the timer again.
+    ''' </summary>
+    Private Sub Pictures_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles OperatingLimits_pic.Paint, OperatingLimitsLegend_pic.Paint
+        trg.Start()
+    End Sub
+
+    Private Sub LargeOperatingLimits_frm_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
+        trg.Dispose()
+    End Sub
+
     Private Sub trg_hit()
-        ' The timer is stopped first so that drawing runs only once.
+        ' The timer is stopped first so that one start draws once.
         trg.Stop()
 
         With Me
@@ -33,11 +45,13 @@ Public Class LargeOperatingLimits_frm
         pt.Y = 0
 
         ' This draws through CreateGraphics, so the chart stays only until the control next
-        ' repaints.
-        GlobalData_mod.TalrifenTools.PaintOperatingLimits(Me.OperatingLimits_pic.CreateGraphics, _
-                                                       Me.OperatingLimits_pic.ClientRectangle, _
-                                                       points, Project.Ref, Project.TE, _
-                                                       Project.TC, pointssp, pt, True)
+        ' repaints, which starts the timer again.
+        Using g As Graphics = Me.OperatingLimits_pic.CreateGraphics
+            GlobalData_mod.TalrifenTools.PaintOperatingLimits(g, _
+                                                           Me.OperatingLimits_pic.ClientRectangle, _
+                                                           points, Project.Ref, Project.TE, _
+                                                           Project.TC, pointssp, pt, True)
+        End Using
         Dim rec As Rectangle
         With Me.OperatingLimitsLegend_pic
 
@@ -60,7 +74,9 @@ Public Class LargeOperatingLimits_frm
                     areacode = row("areacode")
                     rec.Y = rec.Y + n + .Height / 100
                     text = CStr(row("genlim")) & "_" & areacode
-                    n = GlobalData_mod.TalrifenTools.PaintOperatingLimitLegend(.CreateGraphics, rec, areacode, GlobalFunction.GetLanguageText(text))
+                    Using g As Graphics = .CreateGraphics
+                        n = GlobalData_mod.TalrifenTools.PaintOperatingLimitLegend(g, rec, areacode, GlobalFunction.GetLanguageText(text))
+                    End Using
                 End If
             Next
 
@@ -79,7 +95,9 @@ Public Class LargeOperatingLimits_frm
                         text = "Min To " & CInt(rowsp("LoadPct")).ToString & "%"
                     End If
 
-                    n = GlobalData_mod.TalrifenTools.PaintOperatingLimitLegensSpecial(.CreateGraphics, rec, linekey, text)
+                    Using g As Graphics = .CreateGraphics
+                        n = GlobalData_mod.TalrifenTools.PaintOperatingLimitLegensSpecial(g, rec, linekey, text)
+                    End Using
                 End If
             Next
         End With
