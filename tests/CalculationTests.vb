@@ -36,7 +36,16 @@ Public Class CalculationTests
     <Fact>
     Public Sub SinglePointGivesTheValuesAtEvaporatorCompressorAndStandardOrTheViolation()
         OnUI(Sub()
-                 Dim main As Form1 = SinglePoint()
+                 ' a catalogue that also holds a compressor of group SCC, with TK10's values
+                 Dim catalogue As String = Path.Combine(NewDataFolder(), "cplb", "compressor_hfc_hcfc.cdb")
+                 Dim compressors As New SelbeDor.dbCompressor_cls
+                 compressors.ReadFromFile(catalogue, "Compressor")
+                 Dim scc As Object() = compressors.GetId(1).ItemArray
+                 scc(0) = compressors.NextId() : scc(1) = "SCC10" : scc(2) = "SCC"
+                 compressors.locitems.Rows.Add(scc)
+                 compressors.WriteToFile(catalogue, "Compressor")
+                 Dim main As Form1 = StartProgram(True)
+                 main.CalculationMode_combo.SelectedIndex = CalculationModeItems.SingleCalc
                  Assert.Equal("TK10", main.Compressor_combo.Text)
                  main.Calculate_but.PerformClick()
                  Dim result As TreeNode = main.Result_tree.Nodes.Cast(Of TreeNode).Single()
@@ -48,6 +57,12 @@ Public Class CalculationTests
 
                  TypeInto(main.EvapTemp_text, "-40")
                  TypeInto(main.CondTemp_text, "55")
+                 main.Calculate_but.PerformClick()
+                 Assert.Equal({"Outside the operating limits"}, NodeTexts(main.Result_tree.Nodes))
+
+                 ' the one result of a compressor of group SCC is listed once
+                 main.CompressorGroup_combo.SelectedItem = "SCC"
+                 Assert.Equal("SCC10", main.Compressor_combo.Text)
                  main.Calculate_but.PerformClick()
                  Assert.Equal({"Outside the operating limits"}, NodeTexts(main.Result_tree.Nodes))
              End Sub)

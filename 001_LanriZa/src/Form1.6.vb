@@ -440,9 +440,9 @@ nopic:
             Exit Sub
         End If
 
-        ' For group SCC in single-point mode only the first row is added here. The branch below
-        ' adds no rows for SCC when there are several.
-        If Project.CalcMode = CalculationModeItems.SingleCalc And CompressorGroup_combo.SelectedItem.ToString = "SCC" Then
+        ' For group SCC in single-point mode with several rows only the first is added here. The
+        ' branch below adds a single row, and no rows for SCC when there are several.
+        If Project.CalcMode = CalculationModeItems.SingleCalc And CompressorGroup_combo.SelectedItem.ToString = "SCC" And CType(CalcResult, DataBaseTable.DataBaseTable).locitems.Rows.Count > 1 Then
             SetOneResult(CType(CalcResult, DataBaseTable.DataBaseTable).locitems.Rows(0))
         End If
 
@@ -736,6 +736,8 @@ Skip_all:
             For Each noden In .Nodes
                 rwn = CType(noden.Tag, DataRow)
                 If FirstNode Then
+                ' An operating limit warning node has no row to compare.
+                If rwn Is Nothing Then Continue For
                     MinDelta = Abs(ToDouble(rwn("QE")) / 1000 / Project.QEtarget - 1)
                     bestnode = noden
                 Else
