@@ -159,9 +159,10 @@ Partial Public Class Form1
         Dim prname As String
 
 
-        ' Somethin to print ?
+        ' Somethin to print ? The operating limit warning node has no row, nor a parent with one.
         If Result_tree.SelectedNode Is Nothing Then Return
 
+        If Result_tree.SelectedNode.Tag Is Nothing AndAlso Result_tree.SelectedNode.Parent Is Nothing Then Return
         ' Allows user to select a printer and printer settings.
         res = PrintDlg.ShowDialog()
         If res <> DialogResult.OK Then
