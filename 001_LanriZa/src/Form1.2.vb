@@ -110,7 +110,7 @@ Partial Public Class Form1
             ' is never saved. The cases must match ReadOptions.
             For Each tmp In ProgramOptions.Item
                 opt_code = tmp.Item("opt_code").ToString
-                opt_value = ""
+                opt_value = tmp.Item("opt_value").ToString
                 Select Case opt_code
                     Case "PROGLANG_S"
                         opt_value = .ProgramLangauge_string
@@ -133,7 +133,7 @@ Partial Public Class Form1
                     Case "CONDSAT"
                         opt_value = .CondSaturation.ToString
                 End Select
-                ' A row whose code matches no case is written back as an empty string.
+                ' A row whose code matches no case is written back with the value it had.
                 tmp.Item("opt_value") = opt_value
             Next
         End With

@@ -30,11 +30,9 @@ Partial Public Class Form1
             If (result <> DialogResult.OK) Then
                 Exit Sub
             End If
-            ' NeedSave is cleared only when a new name is chosen here; the data itself is written
-            ' after the template check below.
+            ' The data itself is written after the template check below.
             CurFile = SaveProjectFile.FileName
             CurFileDefined = True
-            NeedSave = False
         End If
         'Apre nuovo file
         If File.Exists(CurFile) = False Then
@@ -44,6 +42,8 @@ Partial Public Class Form1
         End If
         'Scrivo i dati nel DB progetto
         WriteData()
+        ' The changes count as saved once the file is written.
+        NeedSave = False
     End Sub
 
     ''' <summary>
