@@ -101,6 +101,7 @@ Partial Public Class Form1
         fh = New About_frm()
 
         fh.ShowDialog()
+        fh.Dispose()
     End Sub
 #End Region
 
@@ -161,8 +162,8 @@ Partial Public Class Form1
 
         ' Somethin to print ? The operating limit warning node has no row, nor a parent with one.
         If Result_tree.SelectedNode Is Nothing Then Return
-
         If Result_tree.SelectedNode.Tag Is Nothing AndAlso Result_tree.SelectedNode.Parent Is Nothing Then Return
+
         ' Allows user to select a printer and printer settings.
         res = PrintDlg.ShowDialog()
         If res <> DialogResult.OK Then
@@ -185,10 +186,12 @@ Partial Public Class Form1
         ' Add the page printing event handler
         AddHandler PrintDoc.PrintPage, AddressOf PrintPage
         ' Print raises PrintPage for each page before it returns, so the document can be disposed
-        ' right after.
-        PrintDoc.Print()
-
-        PrintDoc.Dispose()
+        ' right after, and also when printing fails.
+        Try
+            PrintDoc.Print()
+        Finally
+            PrintDoc.Dispose()
+        End Try
 
 
     End Sub
@@ -271,8 +274,12 @@ Partial Public Class Form1
                 If CalculationMode_combo.SelectedIndex = 0 Then
                     ' Drawings made through CreateGraphics are not kept by the control, so a
                     ' repaint of the picture erases them.
-                    OperatingLimits_pic.CreateGraphics().Clear(Color.White)
-                    OperatingLimitsLegend_pic.CreateGraphics().Clear(Color.White)
+                    Using g As Graphics = OperatingLimits_pic.CreateGraphics()
+                        g.Clear(Color.White)
+                    End Using
+                    Using g As Graphics = OperatingLimitsLegend_pic.CreateGraphics()
+                        g.Clear(Color.White)
+                    End Using
 
                 Else
                     ' get all items for selected compressor
@@ -303,8 +310,12 @@ Partial Public Class Form1
         Catch ex As Exception
             ' Clear diagrams
 
-            OperatingLimits_pic.CreateGraphics().Clear(Color.White)
-            OperatingLimitsLegend_pic.CreateGraphics().Clear(Color.White)
+            Using g As Graphics = OperatingLimits_pic.CreateGraphics()
+                g.Clear(Color.White)
+            End Using
+            Using g As Graphics = OperatingLimitsLegend_pic.CreateGraphics()
+                g.Clear(Color.White)
+            End Using
         End Try
 
     End Sub
@@ -335,13 +346,17 @@ Partial Public Class Form1
         pts.Y = 0
 
         ' paint background and operating limits
-        TalrifenTools.PaintOperatingLimits(OperatingLimits_pic.CreateGraphics(), OperatingLimits_pic.ClientRectangle, rws, Project.Ref, Project.TE, Project.TC, dr, pts, True)
+        Using g As Graphics = OperatingLimits_pic.CreateGraphics()
+            TalrifenTools.PaintOperatingLimits(g, OperatingLimits_pic.ClientRectangle, rws, Project.Ref, Project.TE, Project.TC, dr, pts, True)
+        End Using
 
         ' Paint legends everywhere
         ht = 0
 
         ' Clear legends
-        OperatingLimitsLegend_pic.CreateGraphics.Clear(Color.White)
+        Using g As Graphics = OperatingLimitsLegend_pic.CreateGraphics()
+            g.Clear(Color.White)
+        End Using
 
         ' Info on legend-picture
         pb = OperatingLimitsLegend_pic
@@ -376,7 +391,9 @@ Partial Public Class Form1
                 txt = CStr(item.Item("genlim")) + "_" + curr_genlimit
 
                 ' paint legend in rectangle
-                k = CInt(TalrifenTools.PaintOperatingLimitLegend(pb.CreateGraphics(), rect, curr_genlimit, GetLanguageText(txt)))
+                Using g As Graphics = pb.CreateGraphics()
+                    k = CInt(TalrifenTools.PaintOperatingLimitLegend(g, rect, curr_genlimit, GetLanguageText(txt)))
+                End Using
 
             End If
         Next
@@ -414,7 +431,9 @@ Partial Public Class Form1
                 End If
 
                 ' paint legend in rectangle
-                k = CInt(TalrifenTools.PaintOperatingLimitLegensSpecial(pb.CreateGraphics(), rect, curr_line, txt))
+                Using g As Graphics = pb.CreateGraphics()
+                    k = CInt(TalrifenTools.PaintOperatingLimitLegensSpecial(g, rect, curr_line, txt))
+                End Using
 
             End If
         Next
@@ -562,6 +581,7 @@ Partial Public Class Form1
             SetData()
 
         End If
+        fh.Dispose()
 
     End Sub
 

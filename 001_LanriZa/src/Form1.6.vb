@@ -409,6 +409,7 @@ nopic:
         PictureForm.comprname = rw("CompressorName").ToString
 
         PictureForm.ShowDialog()
+        PictureForm.Dispose()
 
         ' The modal dialog may have covered these controls. Update repaints them at once.
         Detail_grid.Update()
@@ -735,9 +736,9 @@ Skip_all:
 
             For Each noden In .Nodes
                 rwn = CType(noden.Tag, DataRow)
-                If FirstNode Then
                 ' An operating limit warning node has no row to compare.
                 If rwn Is Nothing Then Continue For
+                If FirstNode Then
                     MinDelta = Abs(ToDouble(rwn("QE")) / 1000 / Project.QEtarget - 1)
                     bestnode = noden
                 Else
@@ -779,7 +780,7 @@ Skip_all:
         End If
 
         tt.ShowDialog()
-
+        tt.Dispose()
 
     End Sub
 #End Region
@@ -791,10 +792,14 @@ Skip_all:
     ''' </summary>
     Private Sub ClearOperatingLimitsPic()
         With OperatingLimits_pic
-            .CreateGraphics.Clear(Color.White)
+            Using g As Graphics = .CreateGraphics
+                g.Clear(Color.White)
+            End Using
         End With
         With OperatingLimitsLegend_pic
-            .CreateGraphics.Clear(Color.White)
+            Using g As Graphics = .CreateGraphics
+                g.Clear(Color.White)
+            End Using
         End With
 
     End Sub
@@ -828,6 +833,7 @@ Skip_all:
 
 
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 

@@ -327,6 +327,7 @@ Partial Public Class Form1
         Next
         AccPage.acc = acc
         AccPage.ShowDialog()
+        AccPage.Dispose()
         ' The grid and pictures are refreshed after the modal dialog closes.
         Detail_grid.Update()
         ASERCOM_pic.Update()
@@ -383,9 +384,9 @@ Partial Public Class Form1
     Private Sub OpLimit_RePaint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles OperatingLimits_pic.Paint, OperatingLimitsLegend_pic.Paint
 
         paintdelay.Interval = 50
-        AddHandler paintdelay.Tick, AddressOf Repaint
         ' The handler is taken off first, so the timer holds it once and each tick redraws once.
         RemoveHandler paintdelay.Tick, AddressOf Repaint
+        AddHandler paintdelay.Tick, AddressOf Repaint
         paintdelay.Start()
 
     End Sub
@@ -476,6 +477,7 @@ Partial Public Class Form1
         Dim regKey As Microsoft.Win32.RegistryKey
         regKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\App Paths\LanriZa.exe")
         fullpath = regKey.GetValue("Path")
+        regKey.Close()
 
         Dim DirAppo As String() = fullpath.ToString.Split("\")
         Dim nome As String

@@ -112,10 +112,13 @@ Public Class LargeOperatingLimits_frm
             prDoc.PrinterSettings = prDialog.PrinterSettings
 
             ' The page is drawn by PrintOperatingLimits, and Print returns before prDoc is
-            ' disposed.
+            ' disposed, as it is when printing fails.
             AddHandler prDoc.PrintPage, AddressOf Me.PrintOperatingLimits
-            prDoc.Print()
-            prDoc.Dispose()
+            Try
+                prDoc.Print()
+            Finally
+                prDoc.Dispose()
+            End Try
         End If
     End Sub
 
@@ -245,5 +248,6 @@ Public Class LargeOperatingLimits_frm
 
             End With
         End With
+        fnt.Dispose()
     End Sub
 End Class

@@ -352,8 +352,11 @@ Public Class TabResult_frm
             AddHandler printDocuCustom.PrintPage, AddressOf PrintTabResult
             ' Without this reset a second print would start at page 2 or draw nothing.
             nopage = 0
-            printDocuCustom.Print()
-            printDocuCustom.Dispose()
+            Try
+                printDocuCustom.Print()
+            Finally
+                printDocuCustom.Dispose()
+            End Try
         End If
     End Sub
 
@@ -653,6 +656,7 @@ Public Class TabResult_frm
             Next
 
         End With
+        fontPrint.Dispose() : fontTitle.Dispose()
 
     End Sub
 
@@ -903,6 +907,7 @@ Public Class TabResult_frm
                 Next
             Next
         End With
+        fontPrint.Dispose() : fontTitle.Dispose()
 
     End Sub
 
