@@ -77,25 +77,22 @@ Public Class PrintTests
                  main.IDM_FILE_PRINT.PerformClick()
                  Pump(300)
                  Assert.Empty(opened)
-                 main.Calculate_but.PerformClick()
-                 main.Result_tree.SelectedNode = main.Result_tree.Nodes(0).Nodes(0)
-                 main.IDM_FILE_PRINT.PerformClick()
-                 Pump(300)
-                 Assert.NotEmpty(opened)
 
                  ' nor for the warning of a single point outside the operating limits
                  main.CalculationMode_combo.SelectedIndex = CalculationModeItems.SingleCalc
                  TypeInto(main.EvapTemp_text, "-40")
                  main.Calculate_but.PerformClick()
                  main.Result_tree.SelectedNode = main.Result_tree.Nodes(0)
-                 opened.Clear()
-                 OnDialog(Of Form)(Sub(dialog)
-                                       opened.Add(dialog.GetType().Name)
-                                       dialog.Close()
-                                   End Sub)
                  main.IDM_FILE_PRINT.PerformClick()
                  Pump(300)
                  Assert.Empty(opened)
+                 main.CalculationMode_combo.SelectedIndex = CalculationModeItems.Selection
+                 TypeInto(main.EvapTemp_text, "-12")
+                 main.Calculate_but.PerformClick()
+                 main.Result_tree.SelectedNode = main.Result_tree.Nodes(0).Nodes(0)
+                 main.IDM_FILE_PRINT.PerformClick()
+                 Pump(300)
+                 Assert.NotEmpty(opened)
              End Sub)
     End Sub
 
