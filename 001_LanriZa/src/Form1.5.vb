@@ -274,12 +274,7 @@ Partial Public Class Form1
                 If CalculationMode_combo.SelectedIndex = 0 Then
                     ' Drawings made through CreateGraphics are not kept by the control, so a
                     ' repaint of the picture erases them.
-                    Using g As Graphics = OperatingLimits_pic.CreateGraphics()
-                        g.Clear(Color.White)
-                    End Using
-                    Using g As Graphics = OperatingLimitsLegend_pic.CreateGraphics()
-                        g.Clear(Color.White)
-                    End Using
+                    ClearOperatingLimitsPic()
 
                 Else
                     ' get all items for selected compressor
@@ -310,12 +305,7 @@ Partial Public Class Form1
         Catch ex As Exception
             ' Clear diagrams
 
-            Using g As Graphics = OperatingLimits_pic.CreateGraphics()
-                g.Clear(Color.White)
-            End Using
-            Using g As Graphics = OperatingLimitsLegend_pic.CreateGraphics()
-                g.Clear(Color.White)
-            End Using
+            ClearOperatingLimitsPic()
         End Try
 
     End Sub
