@@ -124,7 +124,7 @@ Public Class DataBaseTable
 
                     End Try
                 Next
-                Me.locitems.Rows.Add(DirectCast(newrow, Object()))
+                Me.locitems.Rows.Add(newrow)
             Loop
         Finally
             ' The file is released even when the select or a row fails.

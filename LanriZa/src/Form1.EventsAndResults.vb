@@ -50,7 +50,7 @@ Partial Public Class Form1
 
         'definiamo il compressore in OK
 
-        rws = CType(CompressorData, DataBaseTable.DataBaseTable).locitems.Select("CompressorName = '" & rw("CompressorName").ToString.Replace("'", "''") & "'", "id ASC")
+        rws = CompressorData.locitems.Select("CompressorName = '" & rw("CompressorName").ToString.Replace("'", "''") & "'", "id ASC")
 
         ' Without a catalogue row for the compressor nothing is drawn on the page.
         If rws.Length = 0 Then
@@ -129,7 +129,7 @@ nopic:
             PrintOneLine(ev.Graphics, s, i, ypos, pfont12)
             ' Sorting by OptionStandard DESC lists standard items before optional ones in every
             ' section.
-            rwo = CType(CompressorOptions, DataBaseTable.DataBaseTable).locitems.Select("CompressorName = '" & CStr(rwc("CompressorName")).Replace("'", "''") & "'", _
+            rwo = CompressorOptions.locitems.Select("CompressorName = '" & CStr(rwc("CompressorName")).Replace("'", "''") & "'", _
                                                                       "OptionStandard DESC")
             ypos += lineheigth
             ' Option lists use half the line height, computed in integers: 12 becomes 6.
@@ -314,7 +314,7 @@ nopic:
             Exit Sub
         End If
 
-        rws = CType(CompressorData, DataBaseTable.DataBaseTable).locitems.Select("CompressorName = '" & Compressor_combo.SelectedItem.ToString.Replace("'", "''") & "'", "id ASC")
+        rws = CompressorData.locitems.Select("CompressorName = '" & Compressor_combo.SelectedItem.ToString.Replace("'", "''") & "'", "id ASC")
         ' Exactly one catalogue row is required. Zero rows or duplicate names leave the labels
         ' blank.
         If rws.Length <> 1 Then
@@ -400,7 +400,7 @@ nopic:
             Exit Sub
         End Try
 
-        rws = CType(CompressorData, DataBaseTable.DataBaseTable).locitems.Select("CompressorName = '" & rw("CompressorName").ToString.Replace("'", "''") & "'", "id ASC")
+        rws = CompressorData.locitems.Select("CompressorName = '" & rw("CompressorName").ToString.Replace("'", "''") & "'", "id ASC")
         If rws.Length = 0 Then
             Exit Sub
         End If
@@ -427,7 +427,7 @@ nopic:
         Dim node As TreeNode
 
         ' With no results a placeholder node is added. Its Tag is a string, not a DataRow.
-        If CType(CalcResult, DataBaseTable.DataBaseTable).locitems.Rows.Count = 0 Then
+        If CalcResult.locitems.Rows.Count = 0 Then
             node = New TreeNode()
             node.Text = "No compressors found"
             node.Tag = "nothing"
@@ -443,21 +443,21 @@ nopic:
 
         ' For group SCC in single-point mode with several rows only the first is added here. The
         ' branch below adds a single row, and no rows for SCC when there are several.
-        If Project.CalcMode = CalculationModeItems.SingleCalc And CompressorGroup_combo.SelectedItem.ToString = "SCC" And CType(CalcResult, DataBaseTable.DataBaseTable).locitems.Rows.Count > 1 Then
-            SetOneResult(CType(CalcResult, DataBaseTable.DataBaseTable).locitems.Rows(0))
+        If Project.CalcMode = CalculationModeItems.SingleCalc And CompressorGroup_combo.SelectedItem.ToString = "SCC" And CalcResult.locitems.Rows.Count > 1 Then
+            SetOneResult(CalcResult.locitems.Rows(0))
         End If
 
-        Select Case CType(CalcResult, DataBaseTable.DataBaseTable).locitems.Rows.Count
+        Select Case CalcResult.locitems.Rows.Count
 
             Case 1 'c'è solo un compressore
 
-                SetOneResult(CType(CalcResult, DataBaseTable.DataBaseTable).locitems.Rows(0))
+                SetOneResult(CalcResult.locitems.Rows(0))
 
             Case Else 'Ci sono diverse righe nella tabella
 
                 If CompressorGroup_combo.SelectedItem.ToString <> "SCC" Then
                     Dim rw As DataRow
-                    For Each rw In CType(CalcResult, DataBaseTable.DataBaseTable).locitems.Rows
+                    For Each rw In CalcResult.locitems.Rows
                         SetOneResult(rw)
                     Next
                 End If
@@ -765,7 +765,7 @@ Skip_all:
         ' and for the print flag.
         Dim tt As TabResult_frm = New TabResult_frm()
 
-        tt.CalcResult = CType(CalcResult, DataBaseTable.DataBaseTable).locitems
+        tt.CalcResult = CalcResult.locitems
 
         If ProgOptions.ProgramUnitSystem = 0 Then
             tt.siunits_prog = True
@@ -823,11 +823,11 @@ Skip_all:
 
             ' The first point's compressor and refrigerant find the catalogue row. Its group then
             ' selects the special operating limits.
-            rws = CType(Compressor, DataBaseTable.DataBaseTable).locitems.Select( _
+            rws = Compressor.locitems.Select( _
                 "CompressorName = '" & CStr(.points(0)("compr")).Replace("'", "''") & _
                 "' AND RefrigerantName = '" & CStr(.points(0)("ref")).Replace("'", "''") & "'", "id ASC")
 
-            .pointssp = CType(OperatingLimitsSpecial, DataBaseTable.DataBaseTable).locitems.Select( _
+            .pointssp = OperatingLimitsSpecial.locitems.Select( _
                 "CompressorGroup = '" & CStr(rws(0)("CompressorGroup")).Replace("'", "''") & _
                     "' AND Refrigerant = '" & CStr(rws(0)("RefrigerantName")).Replace("'", "''") & "'", "id ASC")
 

@@ -180,7 +180,7 @@ Partial Public Class Form1
         Dim optionrows() As DataRow
         Dim value As Double
 
-        op = CType(CompressorData, DataBaseTable.DataBaseTable).locitems. _
+        op = CompressorData.locitems. _
         Select("CompressorName = '" & cmprow.Item("CompressorName").ToString & "'", "id ASC")
         If op.Length <> 1 Then
             MsgBox("Compressor data found " & op.Length.ToString & " rows", MsgBoxStyle.OkOnly, "Error")
@@ -248,7 +248,7 @@ Partial Public Class Form1
             detail.Rows.Add(oneline)
         End With
 
-        optionrows = CType(CompressorOptions, DataBaseTable.DataBaseTable).locitems. _
+        optionrows = CompressorOptions.locitems. _
         Select("CompressorName = '" & cmprow.Item("CompressorName").ToString & "'", "id ASC")
 
         If optionlist.Columns.Count = 0 Then
@@ -293,7 +293,7 @@ Partial Public Class Form1
     ''' no options are loaded.
     ''' </summary>
     Private Sub CompressorAccessories_but_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CompressorAccessories_but.Click
-        If CType(CompressorOptions, DataBaseTable.DataBaseTable).locitems.Rows.Count = 0 Then Exit Sub
+        If CompressorOptions.locitems.Rows.Count = 0 Then Exit Sub
 
         Dim AccPage As New Accessories_frm
         Dim acc As New DataTable
@@ -309,7 +309,7 @@ Partial Public Class Form1
         Catch
             Exit Sub
         End Try
-        For Each row As DataRow In CType(CompressorOptions, DataBaseTable.DataBaseTable).locitems. _
+        For Each row As DataRow In CompressorOptions.locitems. _
         Select("CompressorName = '" & ActCalcResult.Item("CompressorName") & "'", "id ASC")
             oneline(0) = GetLanguageText("OPTION_" & row.Item("OptionCode"))
             ' Codes beginning with "N" get no standard or optional text.
@@ -344,8 +344,8 @@ Partial Public Class Form1
 
         Try
             ' Every language row whose "kolonne" equals the program language opens its document.
-            For Each dget As Object In CType(LanguageNames, DataBaseTable.DataBaseTable).Item
-                If dget.item("kolonne") = CType(ProgOptions, Options_cls).ProgramLangauge_string Then
+            For Each dget As Object In LanguageNames.Item
+                If dget.item("kolonne") = ProgOptions.ProgramLangauge_string Then
                     Dim PathStr As String = ProgDir & "\R407Cinfo\" & dget.item("R407Cdoc")
                     Dim objZipfile As Process = System.Diagnostics.Process.Start(PathStr)
                 End If
@@ -361,8 +361,8 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub ATEXinfo_but_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ATEXinfo_but.Click
         Try
-            For Each dget As Object In CType(LanguageNames, DataBaseTable.DataBaseTable).Item
-                If dget.item("kolonne") = CType(ProgOptions, Options_cls).ProgramLangauge_string Then
+            For Each dget As Object In LanguageNames.Item
+                If dget.item("kolonne") = ProgOptions.ProgramLangauge_string Then
                     Dim PathStr As String = ProgDir & "\ATEXinfo\" & dget.item("ATEXdoc")
                     Dim objZipfile As Process = System.Diagnostics.Process.Start(PathStr)
                 End If

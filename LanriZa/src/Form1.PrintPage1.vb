@@ -31,7 +31,7 @@ Partial Public Class Form1
 
         siunits = (ProgOptions.PrintOutUnitSystem = 0)
 
-        rws = CType(Compressor, DataBaseTable.DataBaseTable).locitems.Select("CompressorName = '" & rw("CompressorName").ToString.Replace("'", "''") & "' AND RefrigerantName = '" & rw("Refrigerant").ToString.Replace("'", "''") & "'", "id ASC")
+        rws = Compressor.locitems.Select("CompressorName = '" & rw("CompressorName").ToString.Replace("'", "''") & "' AND RefrigerantName = '" & rw("Refrigerant").ToString.Replace("'", "''") & "'", "id ASC")
         If rws.Length = 0 Then
             Exit Sub
         End If
@@ -149,11 +149,11 @@ Partial Public Class Form1
             PrintPage1Line(ev.Graphics, "", GetLanguageTextPrint("ABSORBEDCURRENT"), PrintValue(ToDouble(rw("I_st")), 2, UnitTypes.I, siunits), x, ypos, pfontbase)
 
             'limiti operativi, come li stampa LargeOperatingLimits_frm
-            Dim points() As DataRow = CType(OperatingLimits, DataBaseTable.DataBaseTable).locitems.Select("compr = '" & rw("CompressorName").ToString.Replace("'", "''") & "' AND ref = '" & rw("Refrigerant").ToString.Replace("'", "''") & "'", "id ASC")
+            Dim points() As DataRow = OperatingLimits.locitems.Select("compr = '" & rw("CompressorName").ToString.Replace("'", "''") & "' AND ref = '" & rw("Refrigerant").ToString.Replace("'", "''") & "'", "id ASC")
             If points.Length = 0 Then
                 Exit Sub
             End If
-            Dim pointssp() As DataRow = CType(OperatingLimitsSpecial, DataBaseTable.DataBaseTable).locitems.Select("CompressorGroup = '" & group.Replace("'", "''") & "' AND Refrigerant = '" & rw("Refrigerant").ToString.Replace("'", "''") & "'", "id ASC")
+            Dim pointssp() As DataRow = OperatingLimitsSpecial.locitems.Select("CompressorGroup = '" & group.Replace("'", "''") & "' AND Refrigerant = '" & rw("Refrigerant").ToString.Replace("'", "''") & "'", "id ASC")
 
             rect1.X = r.X + 50 * r.Width / 100
             rect1.Width = 48 * r.Width / 100

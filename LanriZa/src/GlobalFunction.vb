@@ -158,7 +158,7 @@ Module GlobalFunction
         Try
             ' Quotes are doubled so that the code can sit inside the DataTable.Select filter
             ' literal.
-            rows = DirectCast(GlobalData_mod.ProgramLanguage, DataBaseTable.DataBaseTable).locitems.Select("textcode = '" & code.Replace("'", "''") & "'")
+            rows = GlobalData_mod.ProgramLanguage.locitems.Select("textcode = '" & code.Replace("'", "''") & "'")
             If rows Is Nothing Then Exit Try
             ' No match, a duplicate textcode or any exception leaves the result as "". Column 2
             ' holds the text.
@@ -174,7 +174,7 @@ Module GlobalFunction
         Try
             ' This is the same lookup as GetLanguageText, but against the print-out language
             ' table.
-            rows = DirectCast(GlobalData_mod.PrintOutLanguage, DataBaseTable.DataBaseTable).locitems.Select("textcode = '" & code.Replace("'", "''") & "'")
+            rows = GlobalData_mod.PrintOutLanguage.locitems.Select("textcode = '" & code.Replace("'", "''") & "'")
             If rows Is Nothing Then Exit Try
             If rows.Length <> 1 Then Exit Try
             language = CType(rows(0)(2), String)

@@ -30,7 +30,7 @@ Public Class Options_frm
         PrintOutLanguage_combo.Items.Clear()
         ' Column 0 holds the id and column 1 the display name; the combos list names in row order
         ' and select the entry whose id matches the stored option.
-        For Each row As DataRow In CType(GlobalData_mod.LanguageNames, DataBaseTable.DataBaseTable).locItems.Rows
+        For Each row As DataRow In GlobalData_mod.LanguageNames.locItems.Rows
             ProgramLanguage_combo.Items.Add(row(1))
             PrintOutLanguage_combo.Items.Add(row(1))
             If locOptions.ProgramLanguage = CInt(row(0)) Then ProgramLanguage_combo.SelectedIndex = ProgramLanguage_combo.Items.Count - 1
@@ -43,7 +43,7 @@ Public Class Options_frm
         GetLanguageTexts = False
         Dim progrStr As String = ProgramLanguage_combo.SelectedItem.ToString
         Dim printStr As String = PrintOutLanguage_combo.SelectedItem.ToString
-        For Each row As DataRow In CType(GlobalData_mod.LanguageNames, DataBaseTable.DataBaseTable).locItems.Rows
+        For Each row As DataRow In GlobalData_mod.LanguageNames.locItems.Rows
             ' Rows are matched by display name, and only an id that differs from the stored one
             ' counts, so picking the current language again reports no change.
             If row(1).ToString = progrStr AndAlso CInt(row(0)) <> Options.ProgramLanguage Then

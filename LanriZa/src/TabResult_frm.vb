@@ -382,9 +382,9 @@ Public Class TabResult_frm
 
         Dim space, linefeed, widthCol, heightRow As Integer
         ' Sizes are in pixels, so text size does not follow the printer's resolution.
-        Dim fontPrint As New Font("Arial", 12, FontStyle.Regular, GraphicsUnit.Pixel, CType(0, Byte))
+        Dim fontPrint As New Font("Arial", 12, FontStyle.Regular, GraphicsUnit.Pixel, 0)
         Dim widthline, heightimage As Integer
-        Dim fontTitle As New Font("Arial", 18, FontStyle.Regular, GraphicsUnit.Pixel, CType(0, Byte))
+        Dim fontTitle As New Font("Arial", 18, FontStyle.Regular, GraphicsUnit.Pixel, 0)
         Dim rectImage As Rectangle
 
         Dim unitsPRI() As String = {"W", "kW"}
@@ -665,9 +665,9 @@ Public Class TabResult_frm
 
 
         Dim space, linefeed, widthCol, heightRow As Integer
-        Dim fontPrint As New Font("Arial", 12, FontStyle.Regular, GraphicsUnit.Pixel, CType(0, Byte))
+        Dim fontPrint As New Font("Arial", 12, FontStyle.Regular, GraphicsUnit.Pixel, 0)
         Dim widthline, heightimage As Integer
-        Dim fontTitle As New Font("Arial", 18, FontStyle.Regular, GraphicsUnit.Pixel, CType(0, Byte))
+        Dim fontTitle As New Font("Arial", 18, FontStyle.Regular, GraphicsUnit.Pixel, 0)
         Dim rectImage As Rectangle
 
         Dim unitlong As String

@@ -259,7 +259,7 @@ Public Class TalrifenTools_cls
                 ' it draws a string with the temperature in pos x,y    
                 x = x - xunit
                 y2 += 1.5 * yunit
-                .DrawString((TEclim_min + i * 5).ToString, pointstrfont, CType(brush2, System.Drawing.Brush), x, y2)
+                .DrawString((TEclim_min + i * 5).ToString, pointstrfont, brush2, x, y2)
 
             Next
 
@@ -278,7 +278,7 @@ Public Class TalrifenTools_cls
                 x2 = xmin2 - 3 * xunit
                 y = y - yunit
 
-                .DrawString((TClim_max - i * 5).ToString, pointstrfont, CType(brush2, System.Drawing.Brush), x2, y)
+                .DrawString((TClim_max - i * 5).ToString, pointstrfont, brush2, x2, y)
 
             Next
 
@@ -286,13 +286,13 @@ Public Class TalrifenTools_cls
             ' draw te and to in axis   
             x = xmax2
             y = yTEeval - yunit
-            .DrawString("To", pointstrfont, CType(brush2, System.Drawing.Brush), x, y)
+            .DrawString("To", pointstrfont, brush2, x, y)
 
             x = xmin2 - 2 * xunit
             y = ymin2 - 2.5 * yunit
             ' The Tc label sits near the top-left corner, 0.2% of the width and height in from
             ' offset.
-            .DrawString("Tc", pointstrfont, CType(brush2, System.Drawing.Brush), xmin, ymax)
+            .DrawString("Tc", pointstrfont, brush2, xmin, ymax)
 
             ' lock and release graphics
         End With
@@ -587,7 +587,7 @@ Public Class TalrifenTools_cls
             rect3.Height = Grphcs.MeasureString(description, pointstrfont, rect3.Width).Height
 
             alto = rect3.Height
-            .DrawString(description, pointstrfont, CType(brush2, System.Drawing.Brush), rect3)
+            .DrawString(description, pointstrfont, brush2, rect3)
 
         End With ' release graphics
         pointstrfont.Dispose() : brush2.Dispose() : pen1.Dispose()
