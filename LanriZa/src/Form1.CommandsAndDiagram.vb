@@ -157,7 +157,6 @@ Partial Public Class Form1
         Dim PrintDlg As New PrintDialog()
         Dim PrintDoc As New PrintDocument()
         Dim res As DialogResult
-        Dim prname As String
 
 
         ' Somethin to print ? The operating limit warning node has no row, nor a parent with one.
@@ -169,9 +168,6 @@ Partial Public Class Form1
         If res <> DialogResult.OK Then
             Return
         End If
-
-        ' Get printer name
-        prname = PrintDlg.PrinterSettings.PrinterName
 
         ' Global variable to hold current page number
         nopage = 0
@@ -221,10 +217,7 @@ Partial Public Class Form1
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub PrintOneLine(ByRef graph As Graphics, ByVal strs As String(), ByVal xpos As Integer(), ByVal y As Integer, ByVal fnt As Font)
-        Dim maxrows As Integer
         Dim k As Integer
-        Dim x As Integer
-        Dim hatchBrush As New SolidBrush(Color.Black)
 
         With graph
 
@@ -252,11 +245,7 @@ Partial Public Class Form1
     ''' <remarks></remarks>
     Private Sub PaintCurrentOperatingLimitsDiagram()
 
-        Dim tms() As Double
-        Dim sumtms As Double
-        Dim i As Integer
         Dim rws() As DataRow
-        Dim ok As Boolean
         Dim comp() As DataRow
         Dim DBtable As DataTable
 
@@ -319,8 +308,6 @@ Partial Public Class Form1
         Dim DBtable As DataTable
         Dim item As DataRow
         Dim txt As String
-        Dim i As Integer
-        Dim ht As Integer
         Dim rect As Drawing.Rectangle
         Dim pb As PictureBox
         Dim pts As Point
@@ -341,7 +328,6 @@ Partial Public Class Form1
         End Using
 
         ' Paint legends everywhere
-        ht = 0
 
         ' Clear legends
         Using g As Graphics = OperatingLimitsLegend_pic.CreateGraphics()
@@ -403,7 +389,6 @@ Partial Public Class Form1
                 ' Increases rectangle with one row
                 rect.Y = rect.Y + k + 1 * pb.Height / 100
 
-                Dim br As Integer
                 If item.Item("fan") Then
                     ' The Substring calls throw if CompressorGroup is shorter than 2 characters or
                     ' the language text is shorter than 4. The exception reaches the caller's
@@ -416,8 +401,7 @@ Partial Public Class Form1
                 Else
                     ' CInt rounds half to even, so a LoadPct of 12.5 prints as 12. The fan
                     ' branches use CStr and keep the decimals.
-                    br = CInt(item.Item("LoadPct"))
-                    txt = "Min To " + br.ToString + "%"
+                    txt = "Min To " + CInt(item.Item("LoadPct")).ToString + "%"
                 End If
 
                 ' paint legend in rectangle
@@ -427,9 +411,6 @@ Partial Public Class Form1
 
             End If
         Next
-
-
-        pb = Nothing
 
         ' Save prented set of operating limits
         OperatingLimits_pic.Tag = rws
@@ -443,12 +424,10 @@ Partial Public Class Form1
     Private Function CheckOperatingLimits2(ByVal rws() As DataRow)
         Dim TEmax As Double
         Dim TEmin As Double
-        Dim TCmax As Double
         Dim TCmin As Double
         Dim LCtemax As Double
         Dim LCtemin As Double
         Dim LCtcmax As Double
-        Dim LCtcmin As Double
         Dim newTEmax As Double
         Dim newTEmin As Double
         Dim i As Integer

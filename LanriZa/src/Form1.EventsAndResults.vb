@@ -19,7 +19,7 @@ Partial Public Class Form1
         Dim stringsize As SizeF
         Dim stringrect As RectangleF
         Dim imagefile As String
-        Dim imagepic As Bitmap = New Bitmap(OperatingLimits_pic.Width, OperatingLimits_pic.Height)
+        Dim imagepic As Bitmap
         Dim rw, rwc As DataRow
         Dim lineheigth As Integer
         Dim pfontbase, pfont12, pfont18 As Drawing.Font
@@ -190,7 +190,6 @@ nopic:
                     stringsize.Width = stringrect.Width
                     stringsize.Height = 1000
                     stringrect.Height = .MeasureString(s(1), pfontbase, stringsize).Height
-                    s(1) = GetLanguageTextPrint("OPTION_" & CStr(rwoc("OptionCode")))
                     .DrawString(s(1), pfontbase, Brushes.Black, stringrect)
                     ypos += stringrect.Height
                 End If
@@ -300,9 +299,7 @@ nopic:
     Private Sub SetStandardVoltage()
         Dim rw As DataRow
         Dim rws() As DataRow
-        Dim voltagelist As String
         Dim voltage() As String
-        Dim voltagedescr As String
         Dim separator() As Char = {CChar("-")}
 
         ' Labels are cleared first so every early exit leaves them blank.
@@ -322,17 +319,14 @@ nopic:
         End If
 
         rw = rws(0)
-        voltagelist = CStr(rw("TensioneStd"))
-        voltage = voltagelist.Split(separator)
+        voltage = CStr(rw("TensioneStd")).Split(separator)
         ' A value with no dash or with more than one dash leaves the labels blank.
         If voltage.Length <> 2 Then
             Exit Sub
         End If
         StdPower_label.Text = GetLanguageText("STANDARD")
-        voltagedescr = GetLanguageText("OPTION_" & voltage(0))
-        StandardPower_label.Text = voltagedescr
-        voltagedescr = GetLanguageText("OPTION_" & voltage(1))
-        StandardPower2_label.Text = voltagedescr
+        StandardPower_label.Text = GetLanguageText("OPTION_" & voltage(0))
+        StandardPower2_label.Text = GetLanguageText("OPTION_" & voltage(1))
 
     End Sub
 
@@ -423,7 +417,6 @@ nopic:
 
 #Region "Imposta il risultato nel tree"
     Private Sub SetResult()
-        Dim sngcount As Short = 0
         Dim node As TreeNode
 
         ' With no results a placeholder node is added. Its Tag is a string, not a DataRow.

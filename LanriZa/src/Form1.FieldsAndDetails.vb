@@ -60,8 +60,6 @@ Partial Public Class Form1
         'attiva o disabilita i campi a seconda 
         'se in standard operation mode
 
-        Dim StandardOpTrue As Boolean = True
-        ' Case False is tested first; Case StandardOpTrue only catches True.
         Select Case Project.StandardOp
             Case False
                 T1_text.Enabled = True
@@ -87,12 +85,11 @@ Partial Public Class Form1
                     Subcooling_combo.Enabled = True
                 End If
 
-            Case StandardOpTrue
+            Case True
                 ' Standard operation always uses T1Mode 0 and no subcooling. T1 is 20 for a
                 ' refrigerant name without "/" and -20 for one containing it.
                 Project.T1Mode = 0
-                Dim MixedR As String = Refrigerant_combo.SelectedItem.ToString
-                Dim Mixed() As String = MixedR.Split("/".ToCharArray)
+                Dim Mixed() As String = Refrigerant_combo.SelectedItem.ToString.Split("/".ToCharArray)
                 If Mixed.Length < 2 Then
                     Project.T1 = 20
                 Else
@@ -346,8 +343,7 @@ Partial Public Class Form1
             ' Every language row whose "kolonne" equals the program language opens its document.
             For Each dget As Object In LanguageNames.Item
                 If dget.item("kolonne") = ProgOptions.ProgramLangauge_string Then
-                    Dim PathStr As String = ProgDir & "\R407Cinfo\" & dget.item("R407Cdoc")
-                    Dim objZipfile As Process = System.Diagnostics.Process.Start(PathStr)
+                    System.Diagnostics.Process.Start(ProgDir & "\R407Cinfo\" & dget.item("R407Cdoc"))
                 End If
             Next
         Catch objException As Exception
@@ -363,8 +359,7 @@ Partial Public Class Form1
         Try
             For Each dget As Object In LanguageNames.Item
                 If dget.item("kolonne") = ProgOptions.ProgramLangauge_string Then
-                    Dim PathStr As String = ProgDir & "\ATEXinfo\" & dget.item("ATEXdoc")
-                    Dim objZipfile As Process = System.Diagnostics.Process.Start(PathStr)
+                    System.Diagnostics.Process.Start(ProgDir & "\ATEXinfo\" & dget.item("ATEXdoc"))
                 End If
             Next
         Catch objException As Exception
@@ -412,8 +407,7 @@ Partial Public Class Form1
     ''' 20.
     ''' </summary>
     Private Sub ReinitializeOpValue()
-        Dim MixedR As String = Refrigerant_combo.SelectedItem.ToString
-        Dim Mixed() As String = MixedR.Split("_".ToCharArray)
+        Dim Mixed() As String = Refrigerant_combo.SelectedItem.ToString.Split("_".ToCharArray)
         If Mixed.Length < 2 Then
             Project.TE = 0 : Project.TC = 40 : Project.StandardOp = True
             Project.T1Mode = 0 : Project.T1 = 20 : Project.T1e = 20 : Project.dT3 = 0
@@ -437,25 +431,20 @@ Partial Public Class Form1
             .Filter = "Tutti i File|*.*|File (*.cdb)|*.cdb"
             ' FilterIndex counts from 1, so *.cdb is preselected.
             .FilterIndex = 2
-            .Title = GetLanguageText("SELECT_NEWDATABASE").ToString
+            .Title = GetLanguageText("SELECT_NEWDATABASE")
             ' Mostra la finestra di dialogo e se l'utente fa clic su OK 
             If .ShowDialog() = Windows.Forms.DialogResult.OK Then
                 Try
-                    Dim returnValue As Short
+                    Dim target As String = cercapath() & "\cplb\compressor_hfc_hcfc.cdb"
 
-                    Dim Str As String = cercapath() & "\cplb\"
-                    Dim FileName As String = "compressor_hfc_hcfc.cdb"
-                    Str += FileName
+                    IO.File.Copy(.FileName, target, True)
 
-                    IO.File.Copy(.FileName, Str, True)
-                    returnValue = MsgBox(GetLanguageText("MSG_UPDATE_DB").ToString, MsgBoxStyle.YesNo)
-
-                    If returnValue = MsgBoxResult.Yes Then
+                    If MsgBox(GetLanguageText("MSG_UPDATE_DB"), MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                         Application.Exit()
                     End If
                 Catch ex As Exception
-                    MsgBox(GetLanguageText("APP_ERROR").ToString + vbNewLine _
-                      + GetLanguageText("ERROR_UPDATE_DB").ToString, _
+                    MsgBox(GetLanguageText("APP_ERROR") + vbNewLine _
+                      + GetLanguageText("ERROR_UPDATE_DB"), _
                       MsgBoxStyle.Critical)
                 End Try
             End If
@@ -479,16 +468,13 @@ Partial Public Class Form1
         fullpath = regKey.GetValue("Path")
         regKey.Close()
 
-        Dim DirAppo As String() = fullpath.ToString.Split("\")
-        Dim nome As String
+        Dim DirAppo As String() = fullpath.Split("\")
         If DirAppo.Length > 0 Then
             DirAppo(DirAppo.Length - 1) = Nothing
 
-            nome = "\"
             ' The join stops before the last element, so clearing that element above does not
             ' change the result.
-            CurFolder = String.Join(nome, DirAppo, 0, DirAppo.Length - 1)
-            CurFolder.ToString()
+            CurFolder = String.Join("\", DirAppo, 0, DirAppo.Length - 1)
         End If
 
         Return CurFolder

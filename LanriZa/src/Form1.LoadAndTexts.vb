@@ -66,7 +66,6 @@ Partial Public Class Form1
     End Sub
     Private Sub ReadOptions()
         Dim opt_code As String
-        Dim dir As String = ProgDir
         ' Unknown option codes are ignored; a non-numeric value for an integer code makes CInt
         ' throw.
         ProgramOptions.ReadFromFile(ProgDir & "\opt.dco", "options")
@@ -140,7 +139,6 @@ Partial Public Class Form1
         ProgramOptions.WriteToFile(ProgDir & "\opt.dco", "options")
     End Sub
     Private Sub InitializeProject()
-        Dim tmp As String
         With Project
             .Customer = "" ' customer name
             .Project = ""
@@ -151,7 +149,6 @@ Partial Public Class Form1
             .Ref = Compressor.Item(0).Item("RefrigerantName").ToString
             .Compressor = Compressor.Item(0).Item("CompressorName").ToString ' Name of selected compressor
             .CompressorGroup = Compressor.Item(0).Item("CompressorGroup").ToString
-            tmp = .Ref
             .TE = 0
             .TC = 40
             .StandardOp = True 'performance based on standard operating condition.
