@@ -10,26 +10,24 @@ Partial Public Class Form1
 
     Private Sub LoadCompressors()
         'Opens the compressor database file (*.cdb)
-        Dim ProgDir2 As String
-        ProgDir2 = ProgDir & "\cplb"
-        Dim YYY() As String
-        YYY = IO.Directory.GetFiles(ProgDir2, "*.cdb")
+        Dim cdbFiles() As String
+        cdbFiles = IO.Directory.GetFiles(ProgDir & "\cplb", "*.cdb")
         ' With no database file the form closes and returns before any table is read, so callers
         ' must not assume the tables are filled.
-        If YYY.Length = 0 Then
+        If cdbFiles.Length = 0 Then
             MsgBox("No compressor data files detected - exiting program", MsgBoxStyle.OkOnly, "Error")
             Me.Close()
             Exit Sub
         End If
         ' Only the first *.cdb file found is used, and every table is read from that same file by
         ' its table name.
-        Compressor.ReadFromFile(YYY(0), "Compressor")
-        CompressorData.ReadFromFile(YYY(0), "CompressorData")
-        Motors.ReadFromFile(YYY(0), "Motors")
-        OperatingLimits.ReadFromFile(YYY(0), "OperatingLimits")
-        OperatingLimitsSpecial.ReadFromFile(YYY(0), "OperatingLimitsSpecial")
-        OperatingLimitsAreaCode.ReadFromFile(YYY(0), "OplimitCode")
-        CompressorOptions.ReadFromFile(YYY(0), "Options")
+        Compressor.ReadFromFile(cdbFiles(0), "Compressor")
+        CompressorData.ReadFromFile(cdbFiles(0), "CompressorData")
+        Motors.ReadFromFile(cdbFiles(0), "Motors")
+        OperatingLimits.ReadFromFile(cdbFiles(0), "OperatingLimits")
+        OperatingLimitsSpecial.ReadFromFile(cdbFiles(0), "OperatingLimitsSpecial")
+        OperatingLimitsAreaCode.ReadFromFile(cdbFiles(0), "OplimitCode")
+        CompressorOptions.ReadFromFile(cdbFiles(0), "Options")
     End Sub
 
 
@@ -307,14 +305,14 @@ Partial Public Class Form1
 
         If StartUp = True Then Exit Sub
 
-        Dim evap As Double
+        Dim superheat As Double
         Dim UnitIsSI As Boolean
         If ProgOptions.ProgramUnitSystem = UnitSystemTypes.SI Then
             UnitIsSI = True
         Else
             UnitIsSI = False
         End If
-        Dim par, par1 As Double
+        Dim liquidTemp As Double
 
         With Project
 
@@ -336,7 +334,6 @@ Partial Public Class Form1
                             GetDataString(tb, .SalesManager)
 
                         Case "EvapTemp_text"
-                            par = .TE
                             GetDataDouble(tb, .TE, UnitTypes.T, UnitIsSI)
                             ClearResultFields()
                             PaintCurrentOperatingLimitsDiagram()
@@ -353,9 +350,9 @@ Partial Public Class Form1
                                 ' Project.T1 is always stored as an absolute suction temperature.
                                 ' In superheat mode the box holds T1 - TE. For example, with TE =
                                 ' -10 and an entry of 8, T1 becomes -2.
-                                evap = .T1 - .TE ' superheat
-                                GetDataDouble(tb, evap, UnitTypes.dT, UnitIsSI)
-                                .T1 = .TE + evap
+                                superheat = .T1 - .TE
+                                GetDataDouble(tb, superheat, UnitTypes.dT, UnitIsSI)
+                                .T1 = .TE + superheat
                             End If
                             ClearResultFields()
                             PaintCurrentOperatingLimitsDiagram()
@@ -364,9 +361,9 @@ Partial Public Class Form1
                             If Project.T1Mode = 0 Then ' suction temperature mode
                                 GetDataDouble(tb, .T1e, UnitTypes.T, UnitIsSI)
                             Else
-                                evap = .T1e - .TE ' superheat
-                                GetDataDouble(tb, evap, UnitTypes.dT, UnitIsSI)
-                                .T1e = .TE + evap
+                                superheat = .T1e - .TE
+                                GetDataDouble(tb, superheat, UnitTypes.dT, UnitIsSI)
+                                .T1e = .TE + superheat
                             End If
                             ClearResultFields()
                             PaintCurrentOperatingLimitsDiagram()
@@ -378,9 +375,9 @@ Partial Public Class Form1
                                 ' Project.dT3 is always stored as subcooling. In liquid
                                 ' temperature mode the box holds TC - dT3. For example, with TC =
                                 ' 40 and an entry of 33, dT3 becomes 7.
-                                par1 = .TC - .dT3 ' liquid temperature
-                                GetDataDouble(tb, par1, UnitTypes.T, UnitIsSI)
-                                .dT3 = .TC - par1
+                                liquidTemp = .TC - .dT3
+                                GetDataDouble(tb, liquidTemp, UnitTypes.T, UnitIsSI)
+                                .dT3 = .TC - liquidTemp
                             End If
 
                             ClearResultFields()
@@ -539,14 +536,13 @@ Partial Public Class Form1
         ' Load project data from file
         Dim res As DialogResult
         Dim filedlg As OpenFileDialog = New OpenFileDialog
-        Dim filter As String = "|"
 
         With filedlg
             .InitialDirectory = ProgDir
             .AddExtension = True
             .CheckFileExists = True
             .DefaultExt = "dca"
-            .Filter = "LanriZa project file" & filter & "*.dca"
+            .Filter = "LanriZa project file|*.dca"
             .Multiselect = False
             .Title = "Open LanriZa Project File"
             res = .ShowDialog

@@ -10,7 +10,6 @@ Partial Public Class Form1
     Private Sub SaveData(ByVal ForceNewName As Boolean)
         Dim result As DialogResult
         Dim SaveProjectFile As SaveFileDialog = New SaveFileDialog()
-        Dim filter As String = "|"
 
         GetAllData()
         If ForceNewName Or (CurFileDefined = False) Then
@@ -19,7 +18,7 @@ Partial Public Class Form1
                 .AddExtension = True
                 .CheckFileExists = False
                 .DefaultExt = "dca"
-                .Filter = "LanriZa project file" + filter + "*.dca"
+                .Filter = "LanriZa project file|*.dca"
                 If (ForceNewName = True) Then
                     .Title = "Save LanriZa project file As..."
                 Else
@@ -51,36 +50,31 @@ Partial Public Class Form1
     ''' so inserting a line renumbers every later key.
     ''' </summary>
     Private Sub WriteData()
-        Dim ber(2) As String
-        Dim x As System.Data.DataRowCollection
+        Dim entry(2) As String
+        Dim rows As System.Data.DataRowCollection = ProjectFile.locitems.Rows
 
-        With ProjectFile
-            x = .locitems.Rows
-        End With
+        rows.Clear()
 
-        x.Clear()
+        entry(0) = "1" : entry(1) = "CUSTOMER" : entry(2) = Project.Customer : rows.Add(entry)
+        entry(0) = (CInt(entry(0)) + 1).ToString : entry(1) = "PROJECT" : entry(2) = Project.Project : rows.Add(entry)
+        entry(0) = (CInt(entry(0)) + 1).ToString : entry(1) = "SALESMANAGER" : entry(2) = Project.SalesManager : rows.Add(entry)
 
-        ber(0) = "1" : ber(1) = "CUSTOMER" : ber(2) = Project.Customer : x.Add(ber)
-        ber(0) = (CInt(ber(0)) + 1).ToString : ber(1) = "PROJECT" : ber(2) = Project.Project : x.Add(ber)
-        ber(0) = (CInt(ber(0)) + 1).ToString : ber(1) = "SALESMANAGER" : ber(2) = Project.SalesManager : x.Add(ber)
+        entry(0) = (CInt(entry(0)) + 1).ToString : entry(1) = "MODE" : entry(2) = Project.CalcMode.ToString : rows.Add(entry)
+        entry(0) = (CInt(entry(0)) + 1).ToString : entry(1) = "REF" : entry(2) = Project.Ref.ToString : rows.Add(entry)
+        entry(0) = (CInt(entry(0)) + 1).ToString : entry(1) = "COMPRESSOR" : entry(2) = Project.Compressor : rows.Add(entry)
+        entry(0) = (CInt(entry(0)) + 1).ToString : entry(1) = "COMPRESSORGROUP" : entry(2) = Project.CompressorGroup : rows.Add(entry)
+        entry(0) = (CInt(entry(0)) + 1).ToString : entry(1) = "TE" : entry(2) = Project.TE.ToString : rows.Add(entry)
+        entry(0) = (CInt(entry(0)) + 1).ToString : entry(1) = "TC" : entry(2) = Project.TC.ToString : rows.Add(entry)
+        entry(0) = (CInt(entry(0)) + 1).ToString : entry(1) = "T1MODE" : entry(2) = Project.T1Mode.ToString : rows.Add(entry)
+        entry(0) = (CInt(entry(0)) + 1).ToString : entry(1) = "T1" : entry(2) = Project.T1.ToString : rows.Add(entry)
+        entry(0) = (CInt(entry(0)) + 1).ToString : entry(1) = "T1E" : entry(2) = Project.T1e.ToString : rows.Add(entry)
+        entry(0) = (CInt(entry(0)) + 1).ToString : entry(1) = "T3MODE" : entry(2) = CStr(Project.T3Mode) : rows.Add(entry)
+        entry(0) = (CInt(entry(0)) + 1).ToString : entry(1) = "DT3" : entry(2) = Project.dT3.ToString : rows.Add(entry)
+        entry(0) = (CInt(entry(0)) + 1).ToString : entry(1) = "POWERSUPPLY" : entry(2) = Project.PowerSupply.ToString : rows.Add(entry)
+        entry(0) = (CInt(entry(0)) + 1).ToString : entry(1) = "SELECTIONCAP" : entry(2) = Project.QEtarget.ToString : rows.Add(entry)
+        entry(0) = (CInt(entry(0)) + 1).ToString : entry(1) = "SELECTIONRANGE" : entry(2) = Project.QErange.ToString : rows.Add(entry)
+        entry(0) = (CInt(entry(0)) + 1).ToString : entry(1) = "STDCALC" : entry(2) = Project.StandardOp.ToString : rows.Add(entry)
 
-        ber(0) = (CInt(ber(0)) + 1).ToString : ber(1) = "MODE" : ber(2) = Project.CalcMode.ToString : x.Add(ber)
-        ber(0) = (CInt(ber(0)) + 1).ToString : ber(1) = "REF" : ber(2) = Project.Ref.ToString : x.Add(ber)
-        ber(0) = (CInt(ber(0)) + 1).ToString : ber(1) = "COMPRESSOR" : ber(2) = Project.Compressor : x.Add(ber)
-        ber(0) = (CInt(ber(0)) + 1).ToString : ber(1) = "COMPRESSORGROUP" : ber(2) = Project.CompressorGroup : x.Add(ber)
-        ber(0) = (CInt(ber(0)) + 1).ToString : ber(1) = "TE" : ber(2) = Project.TE.ToString : x.Add(ber)
-        ber(0) = (CInt(ber(0)) + 1).ToString : ber(1) = "TC" : ber(2) = Project.TC.ToString : x.Add(ber)
-        ber(0) = (CInt(ber(0)) + 1).ToString : ber(1) = "T1MODE" : ber(2) = Project.T1Mode.ToString : x.Add(ber)
-        ber(0) = (CInt(ber(0)) + 1).ToString : ber(1) = "T1" : ber(2) = Project.T1.ToString : x.Add(ber)
-        ber(0) = (CInt(ber(0)) + 1).ToString : ber(1) = "T1E" : ber(2) = Project.T1e.ToString : x.Add(ber)
-        ber(0) = (CInt(ber(0)) + 1).ToString : ber(1) = "T3MODE" : ber(2) = CStr(Project.T3Mode) : x.Add(ber)
-        ber(0) = (CInt(ber(0)) + 1).ToString : ber(1) = "DT3" : ber(2) = Project.dT3.ToString : x.Add(ber)
-        ber(0) = (CInt(ber(0)) + 1).ToString : ber(1) = "POWERSUPPLY" : ber(2) = Project.PowerSupply.ToString : x.Add(ber)
-        ber(0) = (CInt(ber(0)) + 1).ToString : ber(1) = "SELECTIONCAP" : ber(2) = Project.QEtarget.ToString : x.Add(ber)
-        ber(0) = (CInt(ber(0)) + 1).ToString : ber(1) = "SELECTIONRANGE" : ber(2) = Project.QErange.ToString : x.Add(ber)
-        ber(0) = (CInt(ber(0)) + 1).ToString : ber(1) = "STDCALC" : ber(2) = Project.StandardOp.ToString : x.Add(ber)
-
-        x = Nothing
         ' The title is updated only after the file has been written.
         ProjectFile.WriteToFile(CurFile, "project")
         SetProgramTitle()
@@ -141,54 +135,54 @@ Partial Public Class Form1
                 ' anything else as the minimum. The limit is shown in F when the unit system is
                 ' not 0.
                 If (LimitTE(TempValue) = True) Then
-                    Dim ber As New TreeNode
-                    ber.Text = GetLanguageText("ERROR_TE")
+                    Dim node As New TreeNode
+                    node.Text = GetLanguageText("ERROR_TE")
                     If (TempValue < Project.TE) Then
                         If (siUnits = False) Then
                             TempValue = calcSItoUS(TempValue, UnitTypes.T)
                         End If
-                        ber.Text = ber.Text + ", max " + TempValue.ToString + siLabel
+                        node.Text = node.Text + ", max " + TempValue.ToString + siLabel
                     Else
                         If (siUnits = False) Then
                             TempValue = calcSItoUS(TempValue, UnitTypes.T)
                         End If
-                        ber.Text = ber.Text + ", min " + TempValue.ToString + siLabel
+                        node.Text = node.Text + ", min " + TempValue.ToString + siLabel
                     End If
-                    Result_tree.Nodes.Add(ber)
+                    Result_tree.Nodes.Add(node)
                     ok = False
                 End If
                 TempValue = Project.TC
                 If (LimitTC(TempValue) = True) Then
-                    Dim ber As New TreeNode
-                    ber.Text = GetLanguageText("ERROR_TC")
+                    Dim node As New TreeNode
+                    node.Text = GetLanguageText("ERROR_TC")
                     If (TempValue < Project.TC) Then
                         If (siUnits = False) Then
                             TempValue = calcSItoUS(TempValue, UnitTypes.T)
                         End If
-                        ber.Text = ber.Text + ", max " + TempValue.ToString + siLabel
+                        node.Text = node.Text + ", max " + TempValue.ToString + siLabel
                     Else
                         If (siUnits = False) Then
                             TempValue = calcSItoUS(TempValue, UnitTypes.T)
                         End If
-                        ber.Text = ber.Text + ", min " + TempValue.ToString + siLabel
+                        node.Text = node.Text + ", min " + TempValue.ToString + siLabel
                     End If
-                    Result_tree.Nodes.Add(ber)
+                    Result_tree.Nodes.Add(node)
                     ok = False
                 End If
 
                 'Pressione di aspirazione tra TE e T1e
                 If (Project.TE > Project.T1e + 0.01) Or (Project.T1e > Project.T1 + 0.01) Then
-                    Dim ber As New TreeNode
-                    ber.Text = GetLanguageText("ERROR_SUCTION")
-                    Result_tree.Nodes.Add(ber)
+                    Dim node As New TreeNode
+                    node.Text = GetLanguageText("ERROR_SUCTION")
+                    Result_tree.Nodes.Add(node)
                     ok = False
                 End If
 
                 'Pressione di scarico con dT3>0
                 If (Project.dT3 < -0.01) Or (Project.TC - Project.dT3 < Project.TE - 0.01) Then
-                    Dim ber As New TreeNode
-                    ber.Text = GetLanguageText("ERROR_DISCHARGE")
-                    Result_tree.Nodes.Add(ber)
+                    Dim node As New TreeNode
+                    node.Text = GetLanguageText("ERROR_DISCHARGE")
+                    Result_tree.Nodes.Add(node)
                     ok = False
                 End If
 
@@ -198,17 +192,17 @@ Partial Public Class Form1
                 If (Project.StandardOp = False) Then
                     'Pressione di aspirazione tra TE e T1e
                     If (Project.T1e > Project.T1 + 0.01) Then
-                        Dim ber As New TreeNode
-                        ber.Text = GetLanguageText("ERROR_SUCTION")
-                        Result_tree.Nodes.Add(ber)
+                        Dim node As New TreeNode
+                        node.Text = GetLanguageText("ERROR_SUCTION")
+                        Result_tree.Nodes.Add(node)
                         ok = False
                     End If
 
                     'Pressione di scarico con dT3>0
                     If (Project.T3Mode = 0) And (Project.dT3 < -0.01) Then
-                        Dim ber As New TreeNode
-                        ber.Text = GetLanguageText("ERROR_DISCHARGE")
-                        Result_tree.Nodes.Add(ber)
+                        Dim node As New TreeNode
+                        node.Text = GetLanguageText("ERROR_DISCHARGE")
+                        Result_tree.Nodes.Add(node)
                         ok = False
                     End If
                 End If
@@ -231,21 +225,21 @@ Partial Public Class Form1
 
     Private Sub Calculate_SingleCalc()
         Dim comp As DataRow
-        Dim ber() As DataRow
+        Dim rws() As DataRow
 
         If Compressor_combo.SelectedItem Is Nothing Then
             Exit Sub
         End If
         'Cerco il compressore e frigorifero
-        ber = Compressor.locitems.Select("CompressorName = '" + Compressor_combo.SelectedItem.ToString() + "' AND RefrigerantName = '" + Refrigerant_combo.SelectedItem.ToString() + "'", "id ASC")
-        If ber Is Nothing Then
+        rws = Compressor.locitems.Select("CompressorName = '" + Compressor_combo.SelectedItem.ToString() + "' AND RefrigerantName = '" + Refrigerant_combo.SelectedItem.ToString() + "'", "id ASC")
+        If rws Is Nothing Then
             Exit Sub
         End If
         ' Exits unless exactly one row matches the compressor and refrigerant pair.
-        If (ber.Length <> 1) Then
+        If (rws.Length <> 1) Then
             Exit Sub
         End If
-        comp = ber(0)
+        comp = rws(0)
 
         ' For R744_CO2 both the CO2 routine and the general routine run on the same row, each
         ' adding its own result.
@@ -257,7 +251,7 @@ Partial Public Class Form1
 
     Private Sub Calculate_TabulateCalc()
         Dim comp As DataRow
-        Dim ber() As DataRow
+        Dim rws() As DataRow
         Dim i, j, x, y As Integer
         Dim TE0, TC0, T1o, T1eo, dT3o As Double
         Dim TEmin, TEmax, TCmin, TCmax As Double
@@ -266,14 +260,14 @@ Partial Public Class Form1
             Exit Sub
         End If
         'Cerco il compressore e frigorifero
-        ber = Compressor.locitems.Select("CompressorName = '" + Compressor_combo.SelectedItem.ToString() + "' AND RefrigerantName = '" + Refrigerant_combo.SelectedItem.ToString() + "'", "id ASC")
-        If ber Is Nothing Then
+        rws = Compressor.locitems.Select("CompressorName = '" + Compressor_combo.SelectedItem.ToString() + "' AND RefrigerantName = '" + Refrigerant_combo.SelectedItem.ToString() + "'", "id ASC")
+        If rws Is Nothing Then
             Exit Sub
         End If
-        If (ber.Length <> 1) Then
+        If (rws.Length <> 1) Then
             Exit Sub
         End If
-        comp = ber(0)
+        comp = rws(0)
 
         'Salvo parametri limiti attuali
         TE0 = Project.TE
@@ -365,14 +359,13 @@ Partial Public Class Form1
         Dim k(9) As Double
 
         'Scompongo la formula
-        Dim OpTemp(9) As Double
-        Dim tt(1) As String
+        Dim Qk(9) As Double
 
         TE0 = Project.TE
         TC0 = Project.TC
 
         For i = 0 To 9
-            OpTemp(i) = ToDouble(CStr(comp(5 + i)))
+            Qk(i) = ToDouble(CStr(comp(5 + i)))
             Pk(i) = ToDouble(CStr(comp(15 + i)))
             Gk(i) = ToDouble(CStr(comp(25 + i)))
         Next
@@ -395,7 +388,7 @@ Partial Public Class Form1
         P = 0
         G = 0
         For i = 0 To 9
-            QE = QE + OpTemp(i) * k(i)
+            QE = QE + Qk(i) * k(i)
             P = P + Pk(i) * k(i)
             G = G + Gk(i) * k(i)
         Next
@@ -467,14 +460,13 @@ Partial Public Class Form1
         Dim k(9) As Double
 
         'Scompongo la formula
-        Dim OpTemp(9) As Double
-        Dim tt(1) As String
+        Dim Qk(9) As Double
 
         TE0 = Project.TE
         TC0 = Project.TC
 
         For i = 0 To 9
-            OpTemp(i) = ToDouble(CStr(comp(5 + i)))
+            Qk(i) = ToDouble(CStr(comp(5 + i)))
             Pk(i) = ToDouble(CStr(comp(15 + i)))
             Gk(i) = ToDouble(CStr(comp(25 + i)))
         Next
@@ -495,7 +487,7 @@ Partial Public Class Form1
         P = 0
         G = 0
         For i = 0 To 9
-            QE = QE + OpTemp(i) * k(i)
+            QE = QE + Qk(i) * k(i)
             P = P + Pk(i) * k(i)
             G = G + Gk(i) * k(i)
         Next
@@ -573,7 +565,7 @@ Partial Public Class Form1
 
         ' Refrigerant names containing "/" use a reference suction of TE + 10 K; all others use 20
         ' °C.
-        If (TT.Length < "2") Then
+        If (TT.Length < 2) Then
             T2 = 20 + KK
         Else
             T2 = TE + 10
@@ -600,7 +592,6 @@ Partial Public Class Form1
         'Densità ed effetto frigorifero con T1
         T2 = Project.T1 + KK
         ro2 = 1 / RefCalc.VTP(T2, Pe, 1, -1)
-        T2 = Project.T1 + KK
         h2 = RefCalc.HTP(T2, Pe, 1, -1)
         QEk = h2 - h3e
 
@@ -610,7 +601,6 @@ Partial Public Class Form1
         QE_k = QE * ro2 / ro1 * QEk / QEstd
         QE = QE * ro2 / ro1 * QEreal / QEstd
         G = G * ro2 / ro1
-        P = P
     End Sub
 
     ''' <summary>
@@ -621,7 +611,7 @@ Partial Public Class Form1
         Dim powerW(21) As Double          'Power
         Dim currentA(21) As Double        'Current
         Dim motor As DataRow()
-        Dim com As DataRow()
+        Dim motortable As DataRow()
         Dim CalculatedCurrent As Double
 
         CalculatedCurrent = 0
@@ -630,20 +620,20 @@ Partial Public Class Form1
         motor = CompressorData.locitems.Select("CompressorName = '" + CStr(comp("CompressorName")) + "'", "id ASC")
         If (motor.Length = 1) Then
             'Carico tabella
-            com = Motors.locitems.Select("MotorCode = '" + CStr(motor(0)("CodMotore")) + "'", "id ASC")
-            If (com.Length = 1) Then
+            motortable = Motors.locitems.Select("MotorCode = '" + CStr(motor(0)("CodMotore")) + "'", "id ASC")
+            If (motortable.Length = 1) Then
                 ' Columns W1 to W22 and A1 to A22 fill indices 0 to 21; a missing or unreadable
                 ' column gives 0.
                 For i = 1 To 22
                     Try
-                        powerW(i - 1) = ToDouble(CStr(com(0)("W" + i.ToString)))
-                        currentA(i - 1) = ToDouble(CStr(com(0)("A" + i.ToString)))
+                        powerW(i - 1) = ToDouble(CStr(motortable(0)("W" + i.ToString)))
+                        currentA(i - 1) = ToDouble(CStr(motortable(0)("A" + i.ToString)))
                     Catch ex As Exception
                         powerW(i - 1) = 0
                         currentA(i - 1) = 0
                     End Try
                 Next
-                j = CInt(com(0)("WMAX"))
+                j = CInt(motortable(0)("WMAX"))
                 ' Capped at 21 so that index i + 1 stays inside the arrays.
                 j = Math.Min(j, 21)
                 ' When no segment brackets P, the loop leaves i at j - 1 and that last segment is
