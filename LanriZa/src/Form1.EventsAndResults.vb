@@ -13,7 +13,7 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub PrintPage2(ByVal sender As Object, ByVal ev As Drawing.Printing.PrintPageEventArgs)
         Dim imagelen As Integer
-        Dim i() As Integer = New Integer(5) {}
+        Dim x() As Integer = New Integer(5) {}
         Dim s() As String = New String(5) {}
         Dim imagerect, r As Rectangle
         Dim stringsize As SizeF
@@ -67,12 +67,12 @@ Partial Public Class Form1
         r.Height = ev.PageBounds.Height * 18 / 20
 
         ' Column x positions as percentages of the content width, offset by the left margin.
-        i(0) = r.X + r.Width * 2 / 100
-        i(1) = r.X + r.Width * 12 / 100
-        i(2) = r.X + r.Width * 45 / 100
-        i(3) = r.X + r.Width * 52 / 100
-        i(4) = r.X + r.Width * 62 / 100
-        i(5) = r.X + r.Width * 98 / 100
+        x(0) = r.X + r.Width * 2 / 100
+        x(1) = r.X + r.Width * 12 / 100
+        x(2) = r.X + r.Width * 45 / 100
+        x(3) = r.X + r.Width * 52 / 100
+        x(4) = r.X + r.Width * 62 / 100
+        x(5) = r.X + r.Width * 98 / 100
 
         With ev.Graphics
             'Stampa fotografia prodotto.
@@ -112,7 +112,7 @@ nopic:
             s(4) = ""
             s(5) = ""
 
-            PrintOneLine(ev.Graphics, s, i, ypos, pfont18)
+            PrintOneLine(ev.Graphics, s, x, ypos, pfont18)
             ' The header takes three lines. old_stringrect_y keeps the top of the option block so
             ' the power supply column starts at the same height.
             ypos += 3 * lineheigth
@@ -126,7 +126,7 @@ nopic:
             s(4) = ""
             s(5) = ""
 
-            PrintOneLine(ev.Graphics, s, i, ypos, pfont12)
+            PrintOneLine(ev.Graphics, s, x, ypos, pfont12)
             ' Sorting by OptionStandard DESC lists standard items before optional ones in every
             ' section.
             rwo = CompressorOptions.locitems.Select("CompressorName = '" & CStr(rwc("CompressorName")).Replace("'", "''") & "'", _
@@ -150,13 +150,13 @@ nopic:
                     ' An option with no translated text draws nothing. The line advance above
                     ' still applies, so it leaves a blank gap.
                     If s(1).Length > 0 Then
-                        .DrawString(s(0), pfontbase, Brushes.Black, i(0), ypos)
-                        stringrect.X = i(1)
+                        .DrawString(s(0), pfontbase, Brushes.Black, x(0), ypos)
+                        stringrect.X = x(1)
                         stringrect.Y = ypos
                         ' The description wraps inside this rectangle. The 1000 height cap only
                         ' bounds MeasureString, and the measured height moves ypos down by the
                         ' wrapped text.
-                        stringrect.Width = r.Width * 48 / 100 - i(1)
+                        stringrect.Width = r.Width * 48 / 100 - x(1)
                         stringsize.Width = stringrect.Width
                         stringsize.Height = 1000
                         stringrect.Height = .MeasureString(s(1), pfontbase, stringsize).Height
@@ -171,7 +171,7 @@ nopic:
             'stampa Alimentazione
             ypos = old_stringrect_y
             s(1) = GetLanguageTextPrint("POWERSUPPLY")
-            .DrawString(s(1), pfont12, Brushes.Black, i(3), ypos)
+            .DrawString(s(1), pfont12, Brushes.Black, x(3), ypos)
             ypos += 2 * lineheigth
             For Each rwoc As DataRow In rwo
                 optype = CStr(rwoc("OptionCode")).Substring(0, 1)
@@ -183,10 +183,10 @@ nopic:
                         s(0) = GetLanguageTextPrint("OPTIONAL")
                     End If
                     s(1) = GetLanguageTextPrint("OPTION_" & CStr(rwoc("OptionCode")))
-                    .DrawString(s(0), pfontbase, Brushes.Black, i(3), ypos)
-                    stringrect.X = i(4)
+                    .DrawString(s(0), pfontbase, Brushes.Black, x(3), ypos)
+                    stringrect.X = x(4)
                     stringrect.Y = ypos
-                    stringrect.Width = r.Width * 98 / 100 - i(4)
+                    stringrect.Width = r.Width * 98 / 100 - x(4)
                     stringsize.Width = stringrect.Width
                     stringsize.Height = 1000
                     stringrect.Height = .MeasureString(s(1), pfontbase, stringsize).Height
@@ -206,10 +206,10 @@ nopic:
                     s(0) = ""
                     s(1) = GetLanguageTextPrint("OPTION_" & CStr(rwoc("OptionCode")))
                     If s(1).Length > 0 Then
-                        .DrawString(s(0), pfontbase, Brushes.Black, i(0), ypos)
-                        stringrect.X = i(1)
+                        .DrawString(s(0), pfontbase, Brushes.Black, x(0), ypos)
+                        stringrect.X = x(1)
                         stringrect.Y = ypos
-                        stringrect.Width = r.Width * 95 / 100 - i(1)
+                        stringrect.Width = r.Width * 95 / 100 - x(1)
                         stringsize.Width = stringrect.Width
                         stringsize.Height = 1000
                         stringrect.Height = .MeasureString(s(1), pfontbase, stringsize).Height
@@ -470,50 +470,50 @@ nopic:
     ''' </summary>
     Private Sub SetOneResult(ByVal rw As DataRow)
         Dim dblperc As Double
-        Dim imperial As Boolean
-        Dim noderevtc As TreeNode
-        Dim noderevtc_at As TreeNode
-        Dim noderevtc_st As TreeNode
-        Dim noderevtc_qeu As TreeNode
-        Dim noderevtc_p As TreeNode
-        Dim noderevtc_qc As TreeNode
-        Dim noderevtc_cop As TreeNode
-        Dim noderevtc_g As TreeNode
-        Dim noderevtc_i As TreeNode
+        Dim siunits As Boolean
+        Dim node_evaporator As TreeNode
+        Dim node_compressor As TreeNode
+        Dim node_standard As TreeNode
+        Dim node_evaporator_qe As TreeNode
+        Dim node_evaporator_p As TreeNode
+        Dim node_evaporator_qc As TreeNode
+        Dim node_evaporator_cop As TreeNode
+        Dim node_evaporator_g As TreeNode
+        Dim node_evaporator_i As TreeNode
 
-        Dim noderevtc_tc_st As TreeNode
-        Dim noderevtc_tc_p As TreeNode
-        Dim noderevtc_tc_qc As TreeNode
-        Dim noderevtc_tc_cop As TreeNode
-        Dim noderevtc_tc_g As TreeNode
-        Dim noderevtc_tc_i As TreeNode
-        Dim noderevtc_at_qe As TreeNode
+        Dim node_standard_qe As TreeNode
+        Dim node_standard_p As TreeNode
+        Dim node_standard_qc As TreeNode
+        Dim node_standard_cop As TreeNode
+        Dim node_standard_g As TreeNode
+        Dim node_standard_i As TreeNode
+        Dim node_compressor_qe As TreeNode
 
         Dim node As New TreeNode()
 
-        noderevtc = New TreeNode()
-        noderevtc_at = New TreeNode()
-        noderevtc_st = New TreeNode()
-        noderevtc_qeu = New TreeNode()
-        noderevtc_p = New TreeNode()
-        noderevtc_qc = New TreeNode()
-        noderevtc_cop = New TreeNode()
-        noderevtc_g = New TreeNode()
-        noderevtc_i = New TreeNode()
+        node_evaporator = New TreeNode()
+        node_compressor = New TreeNode()
+        node_standard = New TreeNode()
+        node_evaporator_qe = New TreeNode()
+        node_evaporator_p = New TreeNode()
+        node_evaporator_qc = New TreeNode()
+        node_evaporator_cop = New TreeNode()
+        node_evaporator_g = New TreeNode()
+        node_evaporator_i = New TreeNode()
 
 
-        noderevtc_tc_st = New TreeNode()
-        noderevtc_tc_p = New TreeNode()
-        noderevtc_tc_qc = New TreeNode()
-        noderevtc_tc_cop = New TreeNode()
-        noderevtc_tc_g = New TreeNode()
-        noderevtc_tc_i = New TreeNode()
-        noderevtc_at_qe = New TreeNode()
+        node_standard_qe = New TreeNode()
+        node_standard_p = New TreeNode()
+        node_standard_qc = New TreeNode()
+        node_standard_cop = New TreeNode()
+        node_standard_g = New TreeNode()
+        node_standard_i = New TreeNode()
+        node_compressor_qe = New TreeNode()
 
         If ProgOptions.ProgramUnitSystem = 0 Then
-            imperial = True
+            siunits = True
         Else
-            imperial = False
+            siunits = False
         End If
 
         ' QE is divided by 1000 before comparing with QEtarget. QE = 10500 with a target of 10
@@ -522,17 +522,17 @@ nopic:
 
         node.Text = rw("CompressorName").ToString
         node.Text += " -  QE = "
-        node.Text += FormatNumber(ToDouble(rw("QE")), 0, UnitTypes.W, imperial)
+        node.Text += FormatNumber(ToDouble(rw("QE")), 0, UnitTypes.W, siunits)
         node.Text += " "
-        node.Text += UnitText(UnitTypes.W, imperial)
+        node.Text += UnitText(UnitTypes.W, siunits)
 
         If Project.CalcMode = CalculationModeItems.Selection Then
 
             ' Positive deviations get an explicit plus sign. Negative ones already carry a minus.
             If dblperc > 0 Then
-                node.Text += "= +" & FormatNumber(dblperc, 2, UnitTypes.none, imperial) & " %"
+                node.Text += "= +" & FormatNumber(dblperc, 2, UnitTypes.none, siunits) & " %"
             Else
-                node.Text += "= " & FormatNumber(dblperc, 2, UnitTypes.none, imperial) & " %"
+                node.Text += "= " & FormatNumber(dblperc, 2, UnitTypes.none, siunits) & " %"
             End If
 
         Else
@@ -551,143 +551,143 @@ nopic:
         node.Tag = rw
 
         'Temperature di riferimento
-        noderevtc.Text = GetLanguageText("ATEVAPORATOR")
-        noderevtc.Tag = rw
+        node_evaporator.Text = GetLanguageText("ATEVAPORATOR")
+        node_evaporator.Tag = rw
         'Condizioni riferite al compressore.
-        noderevtc_at.Text = GetLanguageText("ATCOMPRESSOR")
-        noderevtc_at.Tag = rw
+        node_compressor.Text = GetLanguageText("ATCOMPRESSOR")
+        node_compressor.Tag = rw
 
         'Condizione standard
-        noderevtc_st.Text = GetLanguageText("STANDARDCONDITION")
-        noderevtc_st.Tag = rw
+        node_standard.Text = GetLanguageText("STANDARDCONDITION")
+        node_standard.Tag = rw
 
         With node.Nodes
-            .Add(noderevtc)
-            .Add(noderevtc_at)
-            .Add(noderevtc_st)
+            .Add(node_evaporator)
+            .Add(node_compressor)
+            .Add(node_standard)
         End With
 
-        noderevtc_qeu.Text = GetLanguageText("COOLINGCAPACITY")
-        noderevtc_qeu.Text += " = "
-        noderevtc_qeu.Text += FormatNumber(ToDouble(rw("QE")), 0, UnitTypes.W, imperial)
-        noderevtc_qeu.Text += " "
-        noderevtc_qeu.Text += UnitText(UnitTypes.W, imperial)
+        node_evaporator_qe.Text = GetLanguageText("COOLINGCAPACITY")
+        node_evaporator_qe.Text += " = "
+        node_evaporator_qe.Text += FormatNumber(ToDouble(rw("QE")), 0, UnitTypes.W, siunits)
+        node_evaporator_qe.Text += " "
+        node_evaporator_qe.Text += UnitText(UnitTypes.W, siunits)
 
-        noderevtc_p.Text = GetLanguageText("POWERCONSUMPTION")
-        noderevtc_p.Text += " = "
+        node_evaporator_p.Text = GetLanguageText("POWERCONSUMPTION")
+        node_evaporator_p.Text += " = "
         ' Divided by 1000 before formatting as UnitTypes.Q. For example, 2350 shows as 2.35.
-        noderevtc_p.Text += FormatNumber(ToDouble(rw("P")) / 1000, 2, UnitTypes.Q, imperial)
-        noderevtc_p.Text += " "
-        noderevtc_p.Text += UnitText(UnitTypes.Q, imperial)
+        node_evaporator_p.Text += FormatNumber(ToDouble(rw("P")) / 1000, 2, UnitTypes.Q, siunits)
+        node_evaporator_p.Text += " "
+        node_evaporator_p.Text += UnitText(UnitTypes.Q, siunits)
 
         'inseriamo qc
-        noderevtc_qc.Text = GetLanguageText("CONDENSINGCAP")
-        noderevtc_qc.Text += " = "
-        noderevtc_qc.Text += FormatNumber(ToDouble(rw("QC")) / 1000, 2, UnitTypes.Q, imperial)
-        noderevtc_qc.Text += " "
-        noderevtc_qc.Text += UnitText(UnitTypes.Q, imperial)
+        node_evaporator_qc.Text = GetLanguageText("CONDENSINGCAP")
+        node_evaporator_qc.Text += " = "
+        node_evaporator_qc.Text += FormatNumber(ToDouble(rw("QC")) / 1000, 2, UnitTypes.Q, siunits)
+        node_evaporator_qc.Text += " "
+        node_evaporator_qc.Text += UnitText(UnitTypes.Q, siunits)
 
         'inseriamo il cop/eer
-        noderevtc_cop.Text = GetLanguageText("COP")
-        noderevtc_cop.Text += " = "
-        noderevtc_cop.Text += FormatNumber(ToDouble(rw("COP")), 2, UnitTypes.none, imperial)
+        node_evaporator_cop.Text = GetLanguageText("COP")
+        node_evaporator_cop.Text += " = "
+        node_evaporator_cop.Text += FormatNumber(ToDouble(rw("COP")), 2, UnitTypes.none, siunits)
 
         'inseriamo g
-        noderevtc_g.Text = GetLanguageText("MASSFLOW")
-        noderevtc_g.Text += " = "
+        node_evaporator_g.Text = GetLanguageText("MASSFLOW")
+        node_evaporator_g.Text += " = "
         ' Scaled by 3600, per second to per hour. For example, 0.05 shows as 180.00.
-        noderevtc_g.Text += FormatNumber(ToDouble(rw("G")) * 3600, 2, UnitTypes.G, imperial)
-        noderevtc_g.Text += " "
-        noderevtc_g.Text += UnitText(UnitTypes.G, imperial)
+        node_evaporator_g.Text += FormatNumber(ToDouble(rw("G")) * 3600, 2, UnitTypes.G, siunits)
+        node_evaporator_g.Text += " "
+        node_evaporator_g.Text += UnitText(UnitTypes.G, siunits)
         'inseriamo l'assorbimento
-        noderevtc_i.Text = GetLanguageText("ABSORBEDCURRENT")
-        noderevtc_i.Text += " = "
-        noderevtc_i.Text += FormatNumber(ToDouble(rw("I")), 2, UnitTypes.I, imperial)
-        noderevtc_i.Text += " "
-        noderevtc_i.Text += UnitText(UnitTypes.I, imperial)
+        node_evaporator_i.Text = GetLanguageText("ABSORBEDCURRENT")
+        node_evaporator_i.Text += " = "
+        node_evaporator_i.Text += FormatNumber(ToDouble(rw("I")), 2, UnitTypes.I, siunits)
+        node_evaporator_i.Text += " "
+        node_evaporator_i.Text += UnitText(UnitTypes.I, siunits)
 
-        With noderevtc.Nodes
+        With node_evaporator.Nodes
             'inseriamo qe
-            .Add(noderevtc_qeu)
+            .Add(node_evaporator_qe)
             'Inseriamo la potenza elettrica effettiva.
-            .Add(noderevtc_p)
+            .Add(node_evaporator_p)
             'Inseriamo il cop
-            .Add(noderevtc_cop)
+            .Add(node_evaporator_cop)
             'Inseriamo la portata di massa
-            .Add(noderevtc_g)
+            .Add(node_evaporator_g)
             'Inseriamo l'assorbimento elettrico
-            .Add(noderevtc_i)
+            .Add(node_evaporator_i)
         End With
 
         'inseriamo qe
-        noderevtc_tc_st.Text = GetLanguageText("COOLINGCAPACITY")
-        noderevtc_tc_st.Text += " = "
-        noderevtc_tc_st.Text += FormatNumber(ToDouble(rw("QE_st")), 0, UnitTypes.W, imperial)
-        noderevtc_tc_st.Text += " "
-        noderevtc_tc_st.Text += UnitText(UnitTypes.W, imperial)
+        node_standard_qe.Text = GetLanguageText("COOLINGCAPACITY")
+        node_standard_qe.Text += " = "
+        node_standard_qe.Text += FormatNumber(ToDouble(rw("QE_st")), 0, UnitTypes.W, siunits)
+        node_standard_qe.Text += " "
+        node_standard_qe.Text += UnitText(UnitTypes.W, siunits)
 
         'inseriamo la potenza
-        noderevtc_tc_p.Text = GetLanguageText("POWERCONSUMPTION")
-        noderevtc_tc_p.Text += " = "
-        noderevtc_tc_p.Text += FormatNumber(ToDouble(rw("P_st")) / 1000, 2, UnitTypes.Q, imperial)
-        noderevtc_tc_p.Text += " "
-        noderevtc_tc_p.Text += UnitText(UnitTypes.Q, imperial)
+        node_standard_p.Text = GetLanguageText("POWERCONSUMPTION")
+        node_standard_p.Text += " = "
+        node_standard_p.Text += FormatNumber(ToDouble(rw("P_st")) / 1000, 2, UnitTypes.Q, siunits)
+        node_standard_p.Text += " "
+        node_standard_p.Text += UnitText(UnitTypes.Q, siunits)
 
         'inseriamo qc
-        noderevtc_tc_qc.Text = GetLanguageText("CONDENSINGCAP")
-        noderevtc_tc_qc.Text += " = "
-        noderevtc_tc_qc.Text += FormatNumber(ToDouble(rw("QC_st")) / 1000, 2, UnitTypes.Q, imperial)
-        noderevtc_tc_qc.Text += " "
-        noderevtc_tc_qc.Text += UnitText(UnitTypes.Q, imperial)
+        node_standard_qc.Text = GetLanguageText("CONDENSINGCAP")
+        node_standard_qc.Text += " = "
+        node_standard_qc.Text += FormatNumber(ToDouble(rw("QC_st")) / 1000, 2, UnitTypes.Q, siunits)
+        node_standard_qc.Text += " "
+        node_standard_qc.Text += UnitText(UnitTypes.Q, siunits)
 
         'inseriamo il cop/eer
-        noderevtc_tc_cop.Text = GetLanguageText("COP")
-        noderevtc_tc_cop.Text += " = "
-        noderevtc_tc_cop.Text += FormatNumber(ToDouble(rw("COP_st")), 2, UnitTypes.none, imperial)
+        node_standard_cop.Text = GetLanguageText("COP")
+        node_standard_cop.Text += " = "
+        node_standard_cop.Text += FormatNumber(ToDouble(rw("COP_st")), 2, UnitTypes.none, siunits)
 
         'inseriamo g
-        noderevtc_tc_g.Text = GetLanguageText("MASSFLOW")
-        noderevtc_tc_g.Text += " = "
-        noderevtc_tc_g.Text += FormatNumber(ToDouble(rw("G_st")) * 3600, 2, UnitTypes.G, imperial)
-        noderevtc_tc_g.Text += " "
-        noderevtc_tc_g.Text += UnitText(UnitTypes.G, imperial)
+        node_standard_g.Text = GetLanguageText("MASSFLOW")
+        node_standard_g.Text += " = "
+        node_standard_g.Text += FormatNumber(ToDouble(rw("G_st")) * 3600, 2, UnitTypes.G, siunits)
+        node_standard_g.Text += " "
+        node_standard_g.Text += UnitText(UnitTypes.G, siunits)
 
         'inseriamo l'assorbimento
-        noderevtc_tc_i.Text = GetLanguageText("ABSORBEDCURRENT")
-        noderevtc_tc_i.Text += " = "
-        noderevtc_tc_i.Text += FormatNumber(ToDouble(rw("I_st")), 2, UnitTypes.I, imperial)
-        noderevtc_tc_i.Text += " "
-        noderevtc_tc_i.Text += UnitText(UnitTypes.I, imperial)
+        node_standard_i.Text = GetLanguageText("ABSORBEDCURRENT")
+        node_standard_i.Text += " = "
+        node_standard_i.Text += FormatNumber(ToDouble(rw("I_st")), 2, UnitTypes.I, siunits)
+        node_standard_i.Text += " "
+        node_standard_i.Text += UnitText(UnitTypes.I, siunits)
 
 
-        With noderevtc_st.Nodes
+        With node_standard.Nodes
             'inseriamo qe
-            .Add(noderevtc_tc_st)
+            .Add(node_standard_qe)
             'Inseriamo la potenza elettrica effettiva.
-            .Add(noderevtc_tc_p)
+            .Add(node_standard_p)
             'Inseriamo qc
-            .Add(noderevtc_tc_qc)
+            .Add(node_standard_qc)
 
-            .Add(noderevtc_tc_cop)
+            .Add(node_standard_cop)
 
             'Inseriamo la portata di massa
-            .Add(noderevtc_tc_g)
+            .Add(node_standard_g)
             'Inseriamo l'assorbimento elettrico
-            .Add(noderevtc_tc_i)
+            .Add(node_standard_i)
         End With
 
 
-        noderevtc_at_qe.Text = GetLanguageText("COOLINGCAPACITY")
-        noderevtc_at_qe.Text += " = "
+        node_compressor_qe.Text = GetLanguageText("COOLINGCAPACITY")
+        node_compressor_qe.Text += " = "
 
-        noderevtc_at_qe.Text += FormatNumber(ToDouble(rw("QE_k")), 0, UnitTypes.W, imperial)
-        noderevtc_at_qe.Text += " "
-        noderevtc_at_qe.Text += UnitText(UnitTypes.W, imperial)
-        noderevtc_at.Nodes.Add(noderevtc_at_qe)
+        node_compressor_qe.Text += FormatNumber(ToDouble(rw("QE_k")), 0, UnitTypes.W, siunits)
+        node_compressor_qe.Text += " "
+        node_compressor_qe.Text += UnitText(UnitTypes.W, siunits)
+        node_compressor.Nodes.Add(node_compressor_qe)
 
         ' The condensing capacity at evaporator conditions is listed under the compressor group,
         ' not under the evaporator group.
-        noderevtc_at.Nodes.Add(noderevtc_qc)
+        node_compressor.Nodes.Add(node_evaporator_qc)
 
 ' Rows beyond the operating limits still reach the tree as a bare warning node.
 Skip_all:
@@ -756,24 +756,24 @@ Skip_all:
     Private Sub SetTabulationResult()
         ' Shows the table in a modal dialog. A unit setting of 0 passes True for the program flag
         ' and for the print flag.
-        Dim tt As TabResult_frm = New TabResult_frm()
+        Dim tabform As TabResult_frm = New TabResult_frm()
 
-        tt.CalcResult = CalcResult.locitems
+        tabform.CalcResult = CalcResult.locitems
 
         If ProgOptions.ProgramUnitSystem = 0 Then
-            tt.siunits_prog = True
+            tabform.siunits_prog = True
         Else
-            tt.siunits_prog = False
+            tabform.siunits_prog = False
         End If
 
         If ProgOptions.PrintOutUnitSystem = 0 Then
-            tt.siunits_print = True
+            tabform.siunits_print = True
         Else
-            tt.siunits_print = False
+            tabform.siunits_print = False
         End If
 
-        tt.ShowDialog()
-        tt.Dispose()
+        tabform.ShowDialog()
+        tabform.Dispose()
 
     End Sub
 #End Region

@@ -134,10 +134,10 @@ Partial Public Class Form1
         ActCalcResult = row
 
         ' ricerca il compressore e visualizza
-        For Each Compressor As Object In CompressorGroupRefrigerant.Rows
+        For Each cmp As Object In CompressorGroupRefrigerant.Rows
             ' The first row with an equal name is used.
-            If Compressor.item("Compressorname") = row.Item("CompressorName") Then
-                sel = Compressor
+            If cmp.item("Compressorname") = row.Item("CompressorName") Then
+                sel = cmp
                 Exit For
             End If
         Next
