@@ -260,7 +260,7 @@ Partial Public Class Form1
                 ' has not been painted yet.
 
                 ' Clear diagrams
-                If CalculationMode_combo.SelectedIndex = 0 Then
+                If CalculationMode_combo.SelectedIndex = CalculationModeItems.Selection Then
                     ' Drawings made through CreateGraphics are not kept by the control, so a
                     ' repaint of the picture erases them.
                     ClearOperatingLimitsPic()

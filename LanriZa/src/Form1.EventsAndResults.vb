@@ -1,6 +1,7 @@
 Imports System.Math
 Imports System.Data.OleDb
 Imports SelbeDor
+Imports SelbeDor.CoolPack
 
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
@@ -42,7 +43,7 @@ Partial Public Class Form1
             rw = CType(Result_tree.SelectedNode.Tag, DataRow)
         End If
 
-        If ProgOptions.PrintOutUnitSystem = 0 Then
+        If ProgOptions.PrintOutUnitSystem = UnitSystemTypes.SI Then
             siunits = True
         Else
             siunits = False
@@ -259,7 +260,7 @@ nopic:
         ReinitializeOpValue()
         ' Index 0 is selection mode, which lists compressors for the refrigerant. The other modes
         ' rebuild the group list first and then the refrigerant list.
-        If (CalculationMode_combo.SelectedIndex = 0) Then
+        If (CalculationMode_combo.SelectedIndex = CalculationModeItems.Selection) Then
             CompressorRefrigerantList()
         Else
             DefineCompressorGroupList2()
@@ -354,13 +355,13 @@ nopic:
         ' Index 0 selects a compressor, 1 calculates one point, 2 builds a table.
         Select Case CalculationMode_combo.SelectedIndex
 
-            Case 0 'Selezione di un compressore
+            Case CalculationModeItems.Selection 'Selezione di un compressore
                 Calculate_Selection()
 
-            Case 1 'Calcolo single point
+            Case CalculationModeItems.SingleCalc 'Calcolo single point
                 Calculate_SingleCalc()
 
-            Case 2 'Calcolo dei valori tabulati
+            Case CalculationModeItems.Tabulation 'Calcolo dei valori tabulati
                 Calculate_TabulateCalc()
         End Select
 
@@ -510,7 +511,7 @@ nopic:
         node_standard_i = New TreeNode()
         node_compressor_qe = New TreeNode()
 
-        If ProgOptions.ProgramUnitSystem = 0 Then
+        If ProgOptions.ProgramUnitSystem = UnitSystemTypes.SI Then
             siunits = True
         Else
             siunits = False
@@ -760,13 +761,13 @@ Skip_all:
 
         tabform.CalcResult = CalcResult.locitems
 
-        If ProgOptions.ProgramUnitSystem = 0 Then
+        If ProgOptions.ProgramUnitSystem = UnitSystemTypes.SI Then
             tabform.siunits_prog = True
         Else
             tabform.siunits_prog = False
         End If
 
-        If ProgOptions.PrintOutUnitSystem = 0 Then
+        If ProgOptions.PrintOutUnitSystem = UnitSystemTypes.SI Then
             tabform.siunits_print = True
         Else
             tabform.siunits_print = False

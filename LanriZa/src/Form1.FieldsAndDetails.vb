@@ -16,7 +16,7 @@ Partial Public Class Form1
     Private Sub CalculationModeFieldActivate()
         ' attiva o disabilita i campi a seconda della modalità di calcolo
         Select Case Project.CalcMode
-            Case 0
+            Case CalculationModeItems.Selection
                 ' modo selezione
                 SelectionCapacity_box.Enabled = True : SelectionCapacity_label.Enabled = True
                 SelectionRange_box.Enabled = True : SelectionRange_label.Enabled = True
@@ -27,7 +27,7 @@ Partial Public Class Form1
                 StandardPower_label.Visible = False
                 StandardPower2_label.Visible = False
                 StdPower_label.Visible = False
-            Case 1
+            Case CalculationModeItems.SingleCalc
                 ' modo selezione compressore
                 SelectionCapacity_box.Enabled = False : SelectionCapacity_label.Enabled = False
                 SelectionRange_box.Enabled = False : SelectionRange_label.Enabled = False
@@ -38,7 +38,7 @@ Partial Public Class Form1
                 StandardPower_label.Visible = True
                 StandardPower2_label.Visible = True
                 StdPower_label.Visible = True
-            Case 2
+            Case CalculationModeItems.Tabulation
                 ' modo analisi limiti di impiego
                 SelectionCapacity_box.Enabled = False : SelectionCapacity_label.Enabled = False
                 SelectionRange_box.Enabled = False : SelectionRange_label.Enabled = False
@@ -72,7 +72,7 @@ Partial Public Class Form1
                 ' Mode 2 fixes T1Mode to 1 and T3Mode to 0 and locks both combos, so the user
                 ' cannot change them. Language texts are reapplied after the combo indexes have
                 ' moved.
-                If Project.CalcMode = 2 Then
+                If Project.CalcMode = CalculationModeItems.Tabulation Then
                     Project.T1Mode = 1
                     Project.T3Mode = 0
                     T1Mode_combo.SelectedIndex = 1

@@ -1,5 +1,6 @@
 Imports DataBaseTable
 Imports SelbeDor
+Imports SelbeDor.CoolPack
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
@@ -143,7 +144,7 @@ Partial Public Class Form1
             .Customer = "" ' customer name
             .Project = ""
             .SalesManager = ""
-            .CalcMode = 0 ' 0 = refrigerant table based on evaporating temperature and subcooling  1 = calculations only
+            .CalcMode = CalculationModeItems.Selection
             ' Requires at least one compressor row; row 0 supplies the default refrigerant,
             ' compressor and group.
             .Ref = Compressor.Item(0).Item("RefrigerantName").ToString
@@ -304,10 +305,9 @@ Partial Public Class Form1
     End Sub
     Private Sub SetUnitTexts()
         Dim tmp() As String
-        ' 0 selects SIunits; any other value selects USunits.
-        Dim type As Integer = ProgOptions.ProgramUnitSystem
-        Select Case type
-            Case 0
+        ' SI selects SIunits; any other value selects USunits.
+        Select Case ProgOptions.ProgramUnitSystem
+            Case UnitSystemTypes.SI
                 tmp = SIunits
             Case Else
                 tmp = USunits

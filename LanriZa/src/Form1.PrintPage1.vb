@@ -1,3 +1,5 @@
+Imports SelbeDor.CoolPack
+
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
@@ -29,7 +31,7 @@ Partial Public Class Form1
             rw = CType(Result_tree.SelectedNode.Tag, DataRow)
         End If
 
-        siunits = (ProgOptions.PrintOutUnitSystem = 0)
+        siunits = (ProgOptions.PrintOutUnitSystem = UnitSystemTypes.SI)
 
         rws = Compressor.locitems.Select("CompressorName = '" & rw("CompressorName").ToString.Replace("'", "''") & "' AND RefrigerantName = '" & rw("Refrigerant").ToString.Replace("'", "''") & "'", "id ASC")
         If rws.Length = 0 Then

@@ -1,4 +1,5 @@
 Imports System.IO
+Imports SelbeDor.CoolPack
 
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
@@ -121,7 +122,7 @@ Partial Public Class Form1
         'Controllo limiti operativi impostati
         Dim siUnits As Boolean
         Dim siLabel As String
-        If (ProgOptions.ProgramUnitSystem = 0) Then
+        If (ProgOptions.ProgramUnitSystem = UnitSystemTypes.SI) Then
             siUnits = True
             siLabel = "°C"
         Else
@@ -129,7 +130,7 @@ Partial Public Class Form1
             siLabel = "F"
         End If
         Select Case Project.CalcMode
-            Case 0, 1
+            Case CalculationModeItems.Selection, CalculationModeItems.SingleCalc
                 TempValue = Project.TE
                 ' After LimitTE, a TempValue below Project.TE is reported as the maximum and
                 ' anything else as the minimum. The limit is shown in F when the unit system is
@@ -186,7 +187,7 @@ Partial Public Class Form1
                     ok = False
                 End If
 
-            Case 2
+            Case CalculationModeItems.Tabulation
                 ' Mode 2 checks only T1e against T1 and, for T3Mode 0, the sign of dT3. With
                 ' StandardOp set nothing is checked.
                 If (Project.StandardOp = False) Then
@@ -424,7 +425,7 @@ Partial Public Class Form1
         COP = QE / P
 
         'Verifico i limiti solo in modalità selezione
-        If Project.CalcMode = 0 Then
+        If Project.CalcMode = CalculationModeItems.Selection Then
             ' QEtarget is scaled by 1000 and QErange is a percentage. A target of 10 with a range
             ' of 5 accepts QE from 9500 to 10500.
             If Math.Abs(QE / Project.QEtarget / 1000 - 1) > Project.QErange / 100 Then
@@ -436,7 +437,7 @@ Partial Public Class Form1
         CoLim = "" : QEokTol = CheckOperatingLimits(comp, False, CoLim)
         ' Selection mode adds only compressors inside an operating area. Other modes add every
         ' result with the limit flag and area code.
-        If (Project.CalcMode = 0) Then
+        If (Project.CalcMode = CalculationModeItems.Selection) Then
             'Ok, aggiungo compressore ai dati
             If (QEokTol = True) Then
                 CalcResult.Add(CStr(comp("CompressorName")), Project.Ref, Project.TE, Project.TC, Project.StandardOp, Project.T1, Project.dT3, CStr(Project.PowerSupply), QE, P, G, ip2, QE2_k, COP, QEokTol, CoLim, Project.T1e, QE_k, QE1, P1, G1, ip1, QE1_k, QE1k)
@@ -517,7 +518,7 @@ Partial Public Class Form1
         COP = QE / P
 
         'Verifico i limiti solo in modalità selezione, tranne che per compressore SCC dove esegue sempre il calcolo
-        If Project.CalcMode = 0 Then
+        If Project.CalcMode = CalculationModeItems.Selection Then
             ' SCC compressors skip the capacity filter in selection mode.
             If comp("CompressorGroup") <> "SCC" Then
                 If Math.Abs(QE / Project.QEtarget / 1000 - 1) > Project.QErange / 100 Then
@@ -528,7 +529,7 @@ Partial Public Class Form1
 
         'Ok, verifico i limiti
         CoLim = "" : QEokTol = CheckOperatingLimits(comp, False, CoLim)
-        If (Project.CalcMode = 0) Then
+        If (Project.CalcMode = CalculationModeItems.Selection) Then
             'Ok, aggiungo compressore ai dati
             If (QEokTol = True) Then
                 CalcResult.Add(CStr(comp("CompressorName")), Project.Ref, Project.TE, Project.TC, Project.StandardOp, Project.T1, Project.dT3, CStr(Project.PowerSupply), QE, P, G, ip2, QE2_k, COP, QEokTol, CoLim, Project.T1e, QE_k, QE1, P1, G1, ip1, QE1_k, QE1k)
