@@ -1,5 +1,5 @@
 Imports System
-Imports LanriZa.MainComponentModel
+Imports System.ComponentModel
 Imports LanriZa.GlobalFunction
 Imports System.Drawing.Printing
 Imports LanriZa.GlobalData_mod
