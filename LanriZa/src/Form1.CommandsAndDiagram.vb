@@ -115,7 +115,7 @@ Partial Public Class Form1
             If sender.tag.ToString.ToUpper = "LANGUAGE_" + CStr(itm.item("kolonne")).ToUpper Then
 
                 ' Set new language
-                ProgOptions.ProgramLangauge_string = itm.item("kolonne")
+                ProgOptions.ProgramLanguage_string = itm.item("kolonne")
                 ProgOptions.ProgramLanguage = CInt(itm.item("id"))
 
                 ' Save language

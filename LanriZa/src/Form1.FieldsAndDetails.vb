@@ -342,7 +342,7 @@ Partial Public Class Form1
         Try
             ' Every language row whose "kolonne" equals the program language opens its document.
             For Each dget As Object In LanguageNames.Item
-                If dget.item("kolonne") = ProgOptions.ProgramLangauge_string Then
+                If dget.item("kolonne") = ProgOptions.ProgramLanguage_string Then
                     System.Diagnostics.Process.Start(ProgDir & "\R407Cinfo\" & dget.item("R407Cdoc"))
                 End If
             Next
@@ -358,7 +358,7 @@ Partial Public Class Form1
     Private Sub ATEXinfo_but_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ATEXinfo_but.Click
         Try
             For Each dget As Object In LanguageNames.Item
-                If dget.item("kolonne") = ProgOptions.ProgramLangauge_string Then
+                If dget.item("kolonne") = ProgOptions.ProgramLanguage_string Then
                     System.Diagnostics.Process.Start(ProgDir & "\ATEXinfo\" & dget.item("ATEXdoc"))
                 End If
             Next

@@ -78,7 +78,7 @@ Partial Public Class Form1
                 opt_value = tmp.Item("opt_value").ToString
                 Select Case opt_code
                     Case "PROGLANG_S"
-                        .ProgramLangauge_string = opt_value
+                        .ProgramLanguage_string = opt_value
                     Case "PROGLANG_I"
                         .ProgramLanguage = CInt(opt_value)
                     Case "PRINTLANG_S"
@@ -113,7 +113,7 @@ Partial Public Class Form1
                 opt_value = tmp.Item("opt_value").ToString
                 Select Case opt_code
                     Case "PROGLANG_S"
-                        opt_value = .ProgramLangauge_string
+                        opt_value = .ProgramLanguage_string
                     Case "PROGLANG_I"
                         opt_value = .ProgramLanguage.ToString
                     Case "PRINTLANG_S"
@@ -207,7 +207,7 @@ Partial Public Class Form1
     End Sub
     Private Sub GetLanguageTable()
         LanguageNames.ReadFromFile(ProgDir & "\language.dcl", "languages")
-        ProgramLanguage.GetLanguage(ProgOptions.ProgramLangauge_string, ProgDir & "\language.dcl")
+        ProgramLanguage.GetLanguage(ProgOptions.ProgramLanguage_string, ProgDir & "\language.dcl")
         PrintOutLanguage.GetLanguage(ProgOptions.PrintOutLanguage_string, ProgDir & "\language.dcl")
 
     End Sub

@@ -12,16 +12,12 @@ Module GlobalFunction
         I = 6
         W = 7
     End Enum
-    Private Function CalcFahrenheitToCelcius(ByVal degF As Double) As Double
-        Dim dC As Double
-        dC = ((5 / 9) * (degF - 32))
-        Return dC
+    Private Function CalcFahrenheitToCelsius(ByVal degF As Double) As Double
+        Return ((5 / 9) * (degF - 32))
     End Function
 
-    Private Function CalcCelciusToFahrenheit(ByVal degC As Double) As Double
-        Dim dF As Double
-        dF = ((((9 / 5) * (degC))) + 32)
-        Return dF
+    Private Function CalcCelsiusToFahrenheit(ByVal degC As Double) As Double
+        Return ((((9 / 5) * (degC))) + 32)
     End Function
     ''' <summary>
     ''' An enum value outside the listed cases returns 0. The constants are the standard SI-to-US
@@ -33,7 +29,7 @@ Module GlobalFunction
             Case UnitTypes.none
                 Return SI
             Case UnitTypes.T
-                Return GlobalFunction.CalcCelciusToFahrenheit(SI)
+                Return GlobalFunction.CalcCelsiusToFahrenheit(SI)
             Case UnitTypes.dT
                 ' A temperature difference scales without the 32 offset, so 10 K gives 18 F.
                 Return SI * 1.8
@@ -57,7 +53,7 @@ Module GlobalFunction
             Case UnitTypes.none
                 Return US
             Case UnitTypes.T
-                Return GlobalFunction.CalcFahrenheitToCelcius(US)
+                Return GlobalFunction.CalcFahrenheitToCelsius(US)
             Case UnitTypes.dT
                 Return US / 1.8
             Case UnitTypes.Q
@@ -144,17 +140,15 @@ Module GlobalFunction
 
     Public Function ToStringDec(ByVal number As Double, Optional ByVal nodec As Integer = 2) As String
 
-        Dim dbl As Double
         ' Math.Round throws on negative digits, so a negative count is raised to 0.
         If nodec < 0 Then nodec = 0
         ' The default rounding is to even, so 0.125 with 2 decimals gives 0.12. ToString drops
         ' trailing zeros, so 2.5 prints as "2.5".
-        dbl = Math.Round(number, nodec)
-        Return dbl.ToString
+        Return Math.Round(number, nodec).ToString
     End Function
     Function GetLanguageText(ByVal code As String) As String
         Dim rows As System.Data.DataRow()
-        Dim language As String = ""
+        Dim text As String = ""
         Try
             ' Quotes are doubled so that the code can sit inside the DataTable.Select filter
             ' literal.
@@ -163,24 +157,24 @@ Module GlobalFunction
             ' No match, a duplicate textcode or any exception leaves the result as "". Column 2
             ' holds the text.
             If rows.Length <> 1 Then Exit Try
-            language = CType(rows(0)(2), String)
+            text = CType(rows(0)(2), String)
         Catch ex As Exception
         End Try
-        Return language
+        Return text
     End Function
     Function GetLanguageTextPrint(ByVal code As String) As String
         Dim rows As System.Data.DataRow()
-        Dim language As String = ""
+        Dim text As String = ""
         Try
             ' This is the same lookup as GetLanguageText, but against the print-out language
             ' table.
             rows = GlobalData_mod.PrintOutLanguage.locitems.Select("textcode = '" & code.Replace("'", "''") & "'")
             If rows Is Nothing Then Exit Try
             If rows.Length <> 1 Then Exit Try
-            language = CType(rows(0)(2), String)
+            text = CType(rows(0)(2), String)
         Catch ex As Exception
         End Try
-        Return language
+        Return text
     End Function
     ''' <summary>
     ''' TE is clamped in place to the evaporating range of the current refrigerant. The name is

@@ -7,7 +7,7 @@ Option Infer Off
 Public Class Options_cls
     Public ProgramLanguage As Integer
     Public PrintOutLanguage As Integer
-    Public ProgramLangauge_string As String
+    Public ProgramLanguage_string As String
     Public PrintOutLanguage_string As String
 
     Public ProgramUnitSystem As Integer

@@ -31,7 +31,7 @@ Partial Class Options_frm
         Me.PrintOutLanguage_combo = New System.Windows.Forms.ComboBox()
         Me.ProgramLanguage_combo = New System.Windows.Forms.ComboBox()
         Me.PrintOutLanguage_label = New System.Windows.Forms.Label()
-        Me.ProgramLangauge_label = New System.Windows.Forms.Label()
+        Me.ProgramLanguage_label = New System.Windows.Forms.Label()
         Me.OK_But = New System.Windows.Forms.Button()
         Me.Cancel_but = New System.Windows.Forms.Button()
         Me.UnitSystem_group.SuspendLayout()
@@ -93,7 +93,7 @@ Partial Class Options_frm
         Me.Language_group.Controls.Add(Me.PrintOutLanguage_combo)
         Me.Language_group.Controls.Add(Me.ProgramLanguage_combo)
         Me.Language_group.Controls.Add(Me.PrintOutLanguage_label)
-        Me.Language_group.Controls.Add(Me.ProgramLangauge_label)
+        Me.Language_group.Controls.Add(Me.ProgramLanguage_label)
         Me.Language_group.Location = New System.Drawing.Point(12, 12)
         Me.Language_group.Name = "Language_group"
         Me.Language_group.Size = New System.Drawing.Size(211, 100)
@@ -128,14 +128,14 @@ Partial Class Options_frm
         Me.PrintOutLanguage_label.TabIndex = 2
         Me.PrintOutLanguage_label.Text = "Printout"
         '
-        'ProgramLangauge_label
+        'ProgramLanguage_label
         '
-        Me.ProgramLangauge_label.AutoSize = True
-        Me.ProgramLangauge_label.Location = New System.Drawing.Point(15, 27)
-        Me.ProgramLangauge_label.Name = "ProgramLangauge_label"
-        Me.ProgramLangauge_label.Size = New System.Drawing.Size(46, 13)
-        Me.ProgramLangauge_label.TabIndex = 0
-        Me.ProgramLangauge_label.Text = "Program"
+        Me.ProgramLanguage_label.AutoSize = True
+        Me.ProgramLanguage_label.Location = New System.Drawing.Point(15, 27)
+        Me.ProgramLanguage_label.Name = "ProgramLanguage_label"
+        Me.ProgramLanguage_label.Size = New System.Drawing.Size(46, 13)
+        Me.ProgramLanguage_label.TabIndex = 0
+        Me.ProgramLanguage_label.Text = "Program"
         '
         'OK_But
         '
@@ -183,7 +183,7 @@ Partial Class Options_frm
     Friend WithEvents PrintOutLanguage_combo As System.Windows.Forms.ComboBox
     Friend WithEvents ProgramLanguage_combo As System.Windows.Forms.ComboBox
     Friend WithEvents PrintOutLanguage_label As System.Windows.Forms.Label
-    Friend WithEvents ProgramLangauge_label As System.Windows.Forms.Label
+    Friend WithEvents ProgramLanguage_label As System.Windows.Forms.Label
     Friend WithEvents OK_But As System.Windows.Forms.Button
     Friend WithEvents Cancel_but As System.Windows.Forms.Button
 End Class

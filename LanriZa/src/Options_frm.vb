@@ -18,7 +18,7 @@ Public Class Options_frm
 #Region "Set"
     Private Sub SetTexts()
         Language_group.Text = GlobalFunction.GetLanguageText("LANGUAGE")
-        ProgramLangauge_label.Text = GlobalFunction.GetLanguageText("PROGRAM")
+        ProgramLanguage_label.Text = GlobalFunction.GetLanguageText("PROGRAM")
         PrintOutLanguage_label.Text = GlobalFunction.GetLanguageText("PRINTOUT")
         UnitSystem_group.Text = GlobalFunction.GetLanguageText("UNITSYSTEM")
         ProgramUnitSystem_label.Text = GlobalFunction.GetLanguageText("PROGRAM")
@@ -50,7 +50,7 @@ Public Class Options_frm
                 GetLanguageTexts = True
                 With locOptions
                     .ProgramLanguage = CInt(row(0))
-                    .ProgramLangauge_string = progrStr
+                    .ProgramLanguage_string = progrStr
                 End With
             End If
             If row(1).ToString = printStr AndAlso CInt(row(0)) <> Options.PrintOutLanguage Then
