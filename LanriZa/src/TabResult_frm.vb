@@ -387,15 +387,15 @@ Public Class TabResult_frm
         Dim fontTitle As New Font("Arial", 18, FontStyle.Regular, GraphicsUnit.Pixel, 0)
         Dim rectImage As Rectangle
 
-        Dim unitsPRI() As String = {"W", "kW"}
-        Dim unitsPRE() As String = {"BTU/h", "BTU/s"}
-        Dim PP As Double
+        Dim unitsSI() As String = {"W", "kW"}
+        Dim unitsUS() As String = {"BTU/h", "BTU/s"}
+        Dim cellValue As Double
         Dim px, py As Integer
         Dim colx() As Integer
         Dim rowy() As Integer
 
         Dim tempValue As String
-        Dim oriX, oriYinfoprio1, Ysump As Integer
+        Dim oriX, oriY, Ysump As Integer
         Dim drawRect As Rectangle
 
 
@@ -522,9 +522,9 @@ Public Class TabResult_frm
             'COOLING CAPACITY AT EVAPORATOR
             linefeed = linefeed + 2 * space
             If siunits_print Then
-                .DrawString(GetLanguageTextPrint("COOLINGCAPACITY") & ", " & GetLanguageTextPrint("ATEVAPORATOR") & ", " & unitsPRI(0), fontPrint, Brushes.Black, drawRect.X, linefeed)
+                .DrawString(GetLanguageTextPrint("COOLINGCAPACITY") & ", " & GetLanguageTextPrint("ATEVAPORATOR") & ", " & unitsSI(0), fontPrint, Brushes.Black, drawRect.X, linefeed)
             Else
-                .DrawString(GetLanguageTextPrint("COOLINGCAPACITY") & ", " & GetLanguageTextPrint("ATEVAPORATOR") & ", " & unitsPRE(0), fontPrint, Brushes.Black, drawRect.X, linefeed)
+                .DrawString(GetLanguageTextPrint("COOLINGCAPACITY") & ", " & GetLanguageTextPrint("ATEVAPORATOR") & ", " & unitsUS(0), fontPrint, Brushes.Black, drawRect.X, linefeed)
             End If
 
 
@@ -579,8 +579,8 @@ Public Class TabResult_frm
             For Each TempColumn As DataColumn In LocalResultQE.Columns
                 i = i + 1
                 oriX = colx(i) + widthCol / 2 - .MeasureString(TempColumn.ColumnName, fontPrint).Width / 2
-                oriYinfoprio1 = rowy(0) + heightRow / 2 - .MeasureString(TempColumn.ColumnName, fontPrint).Height / 2
-                .DrawString(TempColumn.ColumnName, fontPrint, Brushes.Black, oriX, oriYinfoprio1)
+                oriY = rowy(0) + heightRow / 2 - .MeasureString(TempColumn.ColumnName, fontPrint).Height / 2
+                .DrawString(TempColumn.ColumnName, fontPrint, Brushes.Black, oriX, oriY)
             Next
 
             Dim iy As Integer = 0
@@ -588,15 +588,15 @@ Public Class TabResult_frm
                 iy = iy + 1
                 ' "-50" is only measured for its height, so every cell in the row is centred on
                 ' the same y.
-                oriYinfoprio1 = rowy(iy) + heightRow / 2 - .MeasureString("-50", fontPrint).Height / 2
+                oriY = rowy(iy) + heightRow / 2 - .MeasureString("-50", fontPrint).Height / 2
                 For i = 0 To LocalResultQE.Columns.Count - 1
                     ' Empty cells fail the conversion to Double, and the catch leaves them blank.
                     ' Column 0 (TE) is reformatted as well.
                     Try
-                        PP = CType(TempRow.Item(i), Double)
-                        tempValue = PP.ToString("0")
+                        cellValue = CType(TempRow.Item(i), Double)
+                        tempValue = cellValue.ToString("0")
                         oriX = colx(i) + widthCol / 2 - .MeasureString(tempValue, fontPrint).Width / 2
-                        .DrawString(tempValue, fontPrint, Brushes.Black, oriX, oriYinfoprio1)
+                        .DrawString(tempValue, fontPrint, Brushes.Black, oriX, oriY)
 
                     Catch
                     End Try
@@ -608,9 +608,9 @@ Public Class TabResult_frm
             ' The next table starts 3 spaces below rowy(Rows.Count), which is the top edge of the
             ' last data row.
             If siunits_print Then
-                .DrawString(GetLanguageTextPrint("POWERCONSUMPTION") & ", " & unitsPRI(1), fontPrint, Brushes.Black, drawRect.X, linefeed)
+                .DrawString(GetLanguageTextPrint("POWERCONSUMPTION") & ", " & unitsSI(1), fontPrint, Brushes.Black, drawRect.X, linefeed)
             Else
-                .DrawString(GetLanguageTextPrint("POWERCONSUMPTION") & ", " & unitsPRE(1), fontPrint, Brushes.Black, drawRect.X, linefeed)
+                .DrawString(GetLanguageTextPrint("POWERCONSUMPTION") & ", " & unitsUS(1), fontPrint, Brushes.Black, drawRect.X, linefeed)
             End If
 
             ' colx and widthCol are reused, because the P table has the same columns; only the y
@@ -634,22 +634,22 @@ Public Class TabResult_frm
             For Each TempColumn As DataColumn In localResultP.Columns
                 i = i + 1
                 oriX = colx(i) + widthCol / 2 - .MeasureString(TempColumn.ColumnName, fontPrint).Width / 2
-                oriYinfoprio1 = rowy(0) + heightRow / 2 - .MeasureString(TempColumn.ColumnName, fontPrint).Height / 2
-                .DrawString(TempColumn.ColumnName, fontPrint, Brushes.Black, oriX, oriYinfoprio1)
+                oriY = rowy(0) + heightRow / 2 - .MeasureString(TempColumn.ColumnName, fontPrint).Height / 2
+                .DrawString(TempColumn.ColumnName, fontPrint, Brushes.Black, oriX, oriY)
             Next
 
             iy = 0
             For Each TempRow As DataRow In localResultP.Rows
                 iy = iy + 1
-                oriYinfoprio1 = rowy(iy) + heightRow / 2 - .MeasureString("-50", fontPrint).Height / 2
+                oriY = rowy(iy) + heightRow / 2 - .MeasureString("-50", fontPrint).Height / 2
                 For i = 0 To localResultP.Columns.Count - 1
                     Try
-                        PP = CType(TempRow.Item(i), Double)
+                        cellValue = CType(TempRow.Item(i), Double)
                         ' P keeps two decimals, matching the "0.00" used when the table was
                         ' filled.
-                        tempValue = PP.ToString("0.00")
+                        tempValue = cellValue.ToString("0.00")
                         oriX = colx(i) + widthCol / 2 - .MeasureString(tempValue, fontPrint).Width / 2
-                        .DrawString(tempValue, fontPrint, Brushes.Black, oriX, oriYinfoprio1)
+                        .DrawString(tempValue, fontPrint, Brushes.Black, oriX, oriY)
                     Catch
                     End Try
                 Next
@@ -671,15 +671,15 @@ Public Class TabResult_frm
         Dim rectImage As Rectangle
 
         Dim unitlong As String
-        Dim unitsPRI() As String = {"W", "kW"}
-        Dim unitsPRE() As String = {"BTU/h", "BTU/s"}
-        Dim PP As Double
+        Dim unitsSI() As String = {"W", "kW"}
+        Dim unitsUS() As String = {"BTU/h", "BTU/s"}
+        Dim cellValue As Double
         Dim px, py As Integer
         Dim colx() As Integer
         Dim rowy() As Integer
 
         Dim tempValue As String
-        Dim oriX, oriYinfoprio1, Ysump As Integer
+        Dim oriX, oriY, Ysump As Integer
         Dim drawRect As Rectangle
 
 
@@ -716,9 +716,9 @@ Public Class TabResult_frm
 
 
             If siunits_print Then
-                .DrawString(GetLanguageTextPrint("COOLINGCAPACITY") & ", " & GetLanguageTextPrint("ATCOMPRESSOR") & ", " & unitsPRI(0), fontPrint, Brushes.Black, drawRect.X, linefeed)
+                .DrawString(GetLanguageTextPrint("COOLINGCAPACITY") & ", " & GetLanguageTextPrint("ATCOMPRESSOR") & ", " & unitsSI(0), fontPrint, Brushes.Black, drawRect.X, linefeed)
             Else
-                .DrawString(GetLanguageTextPrint("COOLINGCAPACITY") & ", " & GetLanguageTextPrint("ATCOMPRESSOR") & ", " & unitsPRE(0), fontPrint, Brushes.Black, drawRect.X, linefeed)
+                .DrawString(GetLanguageTextPrint("COOLINGCAPACITY") & ", " & GetLanguageTextPrint("ATCOMPRESSOR") & ", " & unitsUS(0), fontPrint, Brushes.Black, drawRect.X, linefeed)
             End If
 
             'creating array of coordinates
@@ -759,20 +759,20 @@ Public Class TabResult_frm
             For Each TempColumn As DataColumn In localResultQEcomp.Columns
                 i = i + 1
                 oriX = colx(i) + widthCol / 2 - .MeasureString(TempColumn.ColumnName, fontPrint).Width / 2
-                oriYinfoprio1 = rowy(0) + heightRow / 2 - .MeasureString(TempColumn.ColumnName, fontPrint).Height / 2
-                .DrawString(TempColumn.ColumnName, fontPrint, Brushes.Black, oriX, oriYinfoprio1)
+                oriY = rowy(0) + heightRow / 2 - .MeasureString(TempColumn.ColumnName, fontPrint).Height / 2
+                .DrawString(TempColumn.ColumnName, fontPrint, Brushes.Black, oriX, oriY)
             Next
 
             Dim iy As Integer = 0
             For Each TempRow As DataRow In localResultQEcomp.Rows
                 iy = iy + 1
-                oriYinfoprio1 = rowy(iy) + heightRow / 2 - .MeasureString("-50", fontPrint).Height / 2
+                oriY = rowy(iy) + heightRow / 2 - .MeasureString("-50", fontPrint).Height / 2
                 For i = 0 To localResultQEcomp.Columns.Count - 1
                     Try
-                        PP = CType(TempRow.Item(i), Double)
-                        tempValue = PP.ToString("0")
+                        cellValue = CType(TempRow.Item(i), Double)
+                        tempValue = cellValue.ToString("0")
                         oriX = colx(i) + widthCol / 2 - .MeasureString(tempValue, fontPrint).Width / 2
-                        .DrawString(tempValue, fontPrint, Brushes.Black, oriX, oriYinfoprio1)
+                        .DrawString(tempValue, fontPrint, Brushes.Black, oriX, oriY)
                     Catch
                     End Try
                 Next
@@ -828,20 +828,20 @@ Public Class TabResult_frm
             For Each TempColumn As DataColumn In localResultG.Columns
                 i = i + 1
                 oriX = colx(i) + widthCol / 2 - .MeasureString(TempColumn.ColumnName, fontPrint).Width / 2
-                oriYinfoprio1 = rowy(0) + heightRow / 2 - .MeasureString(TempColumn.ColumnName, fontPrint).Height / 2
-                .DrawString(TempColumn.ColumnName, fontPrint, Brushes.Black, oriX, oriYinfoprio1)
+                oriY = rowy(0) + heightRow / 2 - .MeasureString(TempColumn.ColumnName, fontPrint).Height / 2
+                .DrawString(TempColumn.ColumnName, fontPrint, Brushes.Black, oriX, oriY)
             Next
 
             iy = 0
             For Each TempRow As DataRow In localResultG.Rows
                 iy = iy + 1
-                oriYinfoprio1 = rowy(iy) + heightRow / 2 - .MeasureString("-50", fontPrint).Height / 2
+                oriY = rowy(iy) + heightRow / 2 - .MeasureString("-50", fontPrint).Height / 2
                 For i = 0 To localResultG.Columns.Count - 1
                     Try
-                        PP = CType(TempRow.Item(i), Double)
-                        tempValue = PP.ToString("0.00")
+                        cellValue = CType(TempRow.Item(i), Double)
+                        tempValue = cellValue.ToString("0.00")
                         oriX = colx(i) + widthCol / 2 - .MeasureString(tempValue, fontPrint).Width / 2
-                        .DrawString(tempValue, fontPrint, Brushes.Black, oriX, oriYinfoprio1)
+                        .DrawString(tempValue, fontPrint, Brushes.Black, oriX, oriY)
                     Catch
                     End Try
                 Next
@@ -888,20 +888,20 @@ Public Class TabResult_frm
             For Each TempColumn As DataColumn In localResultI.Columns
                 i = i + 1
                 oriX = colx(i) + widthCol / 2 - .MeasureString(TempColumn.ColumnName, fontPrint).Width / 2
-                oriYinfoprio1 = rowy(0) + heightRow / 2 - .MeasureString(TempColumn.ColumnName, fontPrint).Height / 2
-                .DrawString(TempColumn.ColumnName, fontPrint, Brushes.Black, oriX, oriYinfoprio1)
+                oriY = rowy(0) + heightRow / 2 - .MeasureString(TempColumn.ColumnName, fontPrint).Height / 2
+                .DrawString(TempColumn.ColumnName, fontPrint, Brushes.Black, oriX, oriY)
             Next
 
             iy = 0
             For Each TempRow As DataRow In localResultI.Rows
                 iy = iy + 1
-                oriYinfoprio1 = rowy(iy) + heightRow / 2 - .MeasureString("-50", fontPrint).Height / 2
+                oriY = rowy(iy) + heightRow / 2 - .MeasureString("-50", fontPrint).Height / 2
                 For i = 0 To localResultI.Columns.Count - 1
                     Try
-                        PP = CType(TempRow.Item(i), Double)
-                        tempValue = PP.ToString("0.00")
+                        cellValue = CType(TempRow.Item(i), Double)
+                        tempValue = cellValue.ToString("0.00")
                         oriX = colx(i) + widthCol / 2 - .MeasureString(tempValue, fontPrint).Width / 2
-                        .DrawString(tempValue, fontPrint, Brushes.Black, oriX, oriYinfoprio1)
+                        .DrawString(tempValue, fontPrint, Brushes.Black, oriX, oriY)
                     Catch
                     End Try
                 Next
