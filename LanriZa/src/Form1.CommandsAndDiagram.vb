@@ -406,7 +406,7 @@ Partial Public Class Form1
 
                 ' paint legend in rectangle
                 Using g As Graphics = pb.CreateGraphics()
-                    k = CInt(TalrifenTools.PaintOperatingLimitLegensSpecial(g, rect, curr_line, txt))
+                    k = CInt(TalrifenTools.PaintOperatingLimitLegendSpecial(g, rect, curr_line, txt))
                 End Using
 
             End If

@@ -185,7 +185,7 @@ Partial Public Class Form1
                     If CBool(rowsp("fan")) Then
                         text &= " " & GetLanguageTextPrint("WITHFAN")
                     End If
-                    rec2.Y += CInt(TalrifenTools.PaintOperatingLimitLegensSpecial(ev.Graphics, rec2, linekey, text)) + rec2.Height / 2
+                    rec2.Y += CInt(TalrifenTools.PaintOperatingLimitLegendSpecial(ev.Graphics, rec2, linekey, text)) + rec2.Height / 2
                 End If
             Next
         End With

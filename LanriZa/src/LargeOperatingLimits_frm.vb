@@ -96,7 +96,7 @@ Public Class LargeOperatingLimits_frm
                     End If
 
                     Using g As Graphics = .CreateGraphics
-                        n = GlobalData_mod.TalrifenTools.PaintOperatingLimitLegensSpecial(g, rec, linekey, text)
+                        n = GlobalData_mod.TalrifenTools.PaintOperatingLimitLegendSpecial(g, rec, linekey, text)
                     End Using
                 End If
             Next
@@ -242,7 +242,7 @@ Public Class LargeOperatingLimits_frm
                             text = "Min To " & CStr(rowsp("LoadPct")) & "%"
                         End If
 
-                        GlobalData_mod.TalrifenTools.PaintOperatingLimitLegensSpecial(ev.Graphics, rec2, linekey, text)
+                        GlobalData_mod.TalrifenTools.PaintOperatingLimitLegendSpecial(ev.Graphics, rec2, linekey, text)
                     End If
                 Next
 

@@ -70,7 +70,6 @@ Public Class TalrifenTools_cls
         ' a set of variables to draw the area TC/TE
         Dim areatable As New DataTable
         Dim areacode As String
-        Dim new_noarea As Boolean
         Dim newpoints() As System.Drawing.PointF
         Dim i As Integer
 
@@ -86,7 +85,6 @@ Public Class TalrifenTools_cls
         ' font for area labels
         Dim areaLblFont As Font = New Font(FontFamily.GenericSansSerif, 2 * pointstrsize, FontStyle.Bold)
         'clear the destiny
-        Dim clear_os As Boolean = clear
         If clear Then
             Grphcs.Clear(Color.White)
         End If
@@ -103,7 +101,7 @@ Public Class TalrifenTools_cls
         ' upper limit to the last axis temperature coorrespoding to the maximum evaporatin temperature
         Dim ymax2 As Integer = rect.Height * 90 / 100 + offset.Y
 
-        Dim TElim_max, TEclim_min, TClim_max, TClim_min As Double
+        Dim TElim_max, TElim_min, TClim_max, TClim_min As Double
 
         Dim maxx_nunit As Integer ' number of units (5 in axis temperature) for x axis   
         Dim maxy_nunit As Integer ' number of units (5 in axis temperature) for y axis   
@@ -116,37 +114,37 @@ Public Class TalrifenTools_cls
         Select Case Ref.ToUpper
             Case "R22"
                 TElim_max = TEmax_T(0)
-                TEclim_min = TEmin_T(0)
+                TElim_min = TEmin_T(0)
                 TClim_max = TCmax_T(0)
                 TClim_min = TCmin_T(0)
             Case "R134A"
                 TElim_max = TEmax_T(1)
-                TEclim_min = TEmin_T(1)
+                TElim_min = TEmin_T(1)
                 TClim_max = TCmax_T(1)
                 TClim_min = TCmin_T(1)
             Case "R404A"
                 TElim_max = TEmax_T(2)
-                TEclim_min = TEmin_T(2)
+                TElim_min = TEmin_T(2)
                 TClim_max = TCmax_T(2)
                 TClim_min = TCmin_T(2)
             Case "R507"
                 TElim_max = TEmax_T(3)
-                TEclim_min = TEmin_T(3)
+                TElim_min = TEmin_T(3)
                 TClim_max = TCmax_T(3)
                 TClim_min = TCmin_T(3)
             Case "R407C"
                 TElim_max = TEmax_T(4)
-                TEclim_min = TEmin_T(4)
+                TElim_min = TEmin_T(4)
                 TClim_max = TCmax_T(4)
                 TClim_min = TCmin_T(4)
         End Select
 
         ' number of units (5C in axis temperature) for x axis   
-        maxx_nunit = (TElim_max - TEclim_min) / 5
+        maxx_nunit = (TElim_max - TElim_min) / 5
         ' number of units (5C in axis temperature) for y axis   
         maxy_nunit = (TClim_max - TClim_min) / 5
         ' units of pix in the selected rectangle and temperatures
-        Dim xunit As Double = (xmax2 - xmin2) / (TElim_max - TEclim_min)
+        Dim xunit As Double = (xmax2 - xmin2) / (TElim_max - TElim_min)
         ' The plot spans 8% to 95% of the width and 5% to 90% of the height. Example for a
         ' 1000x500 rectangle with R22: xunit = (950 - 80) / 65 = 13.38 px per °C and yunit = (450
         ' - 25) / 50 = 8.5 px per °C.
@@ -201,23 +199,22 @@ Public Class TalrifenTools_cls
                 Next
 
                 ' compute area
-                new_noarea = True
                 ' The outline runs up the TEmin edge in row order, then back down the TEmax edge,
                 ' so it closes without crossing itself. Rows must be in TC order; n rows give 2n
                 ' vertices.
                 ReDim newpoints(2 * areatable.Rows.Count - 1)
                 incr = -1
-                For ariapixels As Integer = 0 To areatable.Rows.Count - 1
+                For arearow As Integer = 0 To areatable.Rows.Count - 1
                     incr += 1
                     ' X grows with TE from xmin2. Y is flipped so that TClim_min sits on ymax2.
                     ' Example for R22: TE -50, TC 15 maps to (xmin2, ymax2).
-                    newpoints(incr).X = xmin2 + (CDbl(areatable.Rows(ariapixels).Item("TEmin")) - TEclim_min) * xunit
-                    newpoints(incr).Y = ymax2 - (CDbl(areatable.Rows(ariapixels).Item("TC")) - TClim_min) * yunit
+                    newpoints(incr).X = xmin2 + (CDbl(areatable.Rows(arearow).Item("TEmin")) - TElim_min) * xunit
+                    newpoints(incr).Y = ymax2 - (CDbl(areatable.Rows(arearow).Item("TC")) - TClim_min) * yunit
                 Next
-                For ariapixels As Integer = areatable.Rows.Count - 1 To 0 Step -1
+                For arearow As Integer = areatable.Rows.Count - 1 To 0 Step -1
                     incr += 1
-                    newpoints(incr).X = xmin2 + (CDbl(areatable.Rows(ariapixels).Item("TEmax")) - TEclim_min) * xunit
-                    newpoints(incr).Y = ymax2 - (CDbl(areatable.Rows(ariapixels).Item("TC")) - TClim_min) * yunit
+                    newpoints(incr).X = xmin2 + (CDbl(areatable.Rows(arearow).Item("TEmax")) - TElim_min) * xunit
+                    newpoints(incr).Y = ymax2 - (CDbl(areatable.Rows(arearow).Item("TC")) - TClim_min) * yunit
                 Next
                 ' graphics
                 .FillPolygon(opbrsh(clrindx), newpoints)
@@ -226,7 +223,7 @@ Public Class TalrifenTools_cls
         End With
 
         ' ............... DRAW AXES  ...................
-        Dim xTCeval As Integer = xmin2 - xunit * TEclim_min
+        Dim xTCeval As Integer = xmin2 - xunit * TElim_min
         ' Pixel row of TC = 0, equal to ymax2 + TClim_min * yunit. Every table entry has TClim_min
         ' above 0, so this row lies below the plot and is clamped to ymax2; the TE axis then sits
         ' on the bottom edge.
@@ -259,7 +256,7 @@ Public Class TalrifenTools_cls
                 ' it draws a string with the temperature in pos x,y    
                 x = x - xunit
                 y2 += 1.5 * yunit
-                .DrawString((TEclim_min + i * 5).ToString, pointstrfont, brush2, x, y2)
+                .DrawString((TElim_min + i * 5).ToString, pointstrfont, brush2, x, y2)
 
             Next
 
@@ -327,18 +324,17 @@ Public Class TalrifenTools_cls
                 Next
 
                 ' compute area
-                new_noarea = True
                 ReDim newpoints(2 * areatable.Rows.Count - 1)
                 incr = -1
-                For ariapixels As Integer = 0 To areatable.Rows.Count - 1
+                For arearow As Integer = 0 To areatable.Rows.Count - 1
                     incr += 1
-                    newpoints(incr).X = xmin2 + (CDbl(areatable.Rows(ariapixels).Item("TEmin")) - TEclim_min) * xunit
-                    newpoints(incr).Y = ymax2 - (CDbl(areatable.Rows(ariapixels).Item("TC")) - TClim_min) * yunit
+                    newpoints(incr).X = xmin2 + (CDbl(areatable.Rows(arearow).Item("TEmin")) - TElim_min) * xunit
+                    newpoints(incr).Y = ymax2 - (CDbl(areatable.Rows(arearow).Item("TC")) - TClim_min) * yunit
                 Next
-                For ariapixels As Integer = areatable.Rows.Count - 1 To 0 Step -1
+                For arearow As Integer = areatable.Rows.Count - 1 To 0 Step -1
                     incr += 1
-                    newpoints(incr).X = xmin2 + (CDbl(areatable.Rows(ariapixels).Item("TEmax")) - TEclim_min) * xunit
-                    newpoints(incr).Y = ymax2 - (CDbl(areatable.Rows(ariapixels).Item("TC")) - TClim_min) * yunit
+                    newpoints(incr).X = xmin2 + (CDbl(areatable.Rows(arearow).Item("TEmax")) - TElim_min) * xunit
+                    newpoints(incr).Y = ymax2 - (CDbl(areatable.Rows(arearow).Item("TC")) - TClim_min) * yunit
                 Next
                 .DrawPolygon(TCTEpen, newpoints)
 
@@ -380,7 +376,7 @@ Public Class TalrifenTools_cls
 
 
                     TCAverage = ymax2 - (TCAverage - TClim_min) * yunit
-                    TEAverage = xmin2 + (TEAverage - TEclim_min) * xunit
+                    TEAverage = xmin2 + (TEAverage - TElim_min) * xunit
 
                     ' Shifts by half the text size so the label is centred on the point.
                     TEAverage -= .MeasureString(areatable.Rows(0).Item("areacode").ToString.ToUpper, areaLblFont).Width / 2
@@ -399,9 +395,9 @@ Public Class TalrifenTools_cls
         With Grphcs
             ' The cross spans ±1 °C around (TE, TC). It is drawn even when the point is outside
             ' all areas.
-            x1 = xmin2 + (TE - 1 - TEclim_min) * xunit
+            x1 = xmin2 + (TE - 1 - TElim_min) * xunit
             y1 = ymax2 - (TC - 1 - TClim_min) * yunit
-            x2 = xmin2 + (TE + 1 - TEclim_min) * xunit
+            x2 = xmin2 + (TE + 1 - TElim_min) * xunit
             y2 = ymax2 - (TC + 1 - TClim_min) * yunit
 
             .DrawLine(TClpen, x1, y1, x2, y2)
@@ -458,9 +454,9 @@ Public Class TalrifenTools_cls
 
                     ' so at least part of this line is insie area   
                     ' we need to find points that can be shorten the line
-                    Dim xo As Integer = xmin2 + (TE0 - TEclim_min) * xunit
+                    Dim xo As Integer = xmin2 + (TE0 - TElim_min) * xunit
                     Dim yo As Integer = ymax2 - (TC0 - TClim_min) * yunit
-                    Dim xf As Integer = xmin2 + (TE1 - TEclim_min) * xunit
+                    Dim xf As Integer = xmin2 + (TE1 - TElim_min) * xunit
                     Dim yf As Integer = ymax2 - (TC1 - TClim_min) * yunit
 
                     If inside1 And inside2 Then
@@ -491,7 +487,7 @@ Public Class TalrifenTools_cls
                         Next
                         ' check if a check point was obtained
                         If check Then
-                            Dim ixf As Integer = xmin2 + (minte - TEclim_min) * xunit
+                            Dim ixf As Integer = xmin2 + (minte - TElim_min) * xunit
                             Dim iyf As Integer = ymax2 - (minco - TClim_min) * yunit
                             oppensp(id - 1).DashStyle = oppensp_style(id - 1)
                             Grphcs.DrawLine(oppensp(id - 1), xo, yo, ixf, iyf)
@@ -514,7 +510,7 @@ Public Class TalrifenTools_cls
                         Next
                         ' check if a check point was obtained
                         If check Then
-                            Dim ixf As Integer = xmin2 + (minte - TEclim_min) * xunit
+                            Dim ixf As Integer = xmin2 + (minte - TElim_min) * xunit
                             Dim iyf As Integer = ymax2 - (minco - TClim_min) * yunit
                             oppensp(id - 1).DashStyle = oppensp_style(id - 1)
                             Grphcs.DrawLine(oppensp(id - 1), ixf, iyf, xf, yf)
@@ -549,7 +545,6 @@ Public Class TalrifenTools_cls
 
 
         Dim pen1 = New Pen(Color.Black, 1)
-        Dim i1, j1 As Integer
 
         ' get the colors for this area   
         Dim rect2, rect3 As Rectangle
@@ -575,10 +570,6 @@ Public Class TalrifenTools_cls
 
             ' The swatch is a square with side rect.Height, and the text starts 1.5 swatch widths
             ' to its right.
-            i1 = rect2.X + 1.5 * rect2.Width
-            j1 = rect2.Y
-
-
             rect3.X = rect2.X + 1.5 * rect2.Width
             rect3.Y = rect2.Y
             rect3.Width = rect.Width - 1.5 * rect2.Width
@@ -602,7 +593,7 @@ Public Class TalrifenTools_cls
     ' LineId - integer : the id of line as each one have different aspect
     ' txt - string : text cause displayed here will be translated
 
-    Public Function PaintOperatingLimitLegensSpecial(ByVal Grphcs As System.Drawing.Graphics, ByVal rect As System.Drawing.Rectangle, ByVal LineId As Integer, ByVal txt As String)
+    Public Function PaintOperatingLimitLegendSpecial(ByVal Grphcs As System.Drawing.Graphics, ByVal rect As System.Drawing.Rectangle, ByVal LineId As Integer, ByVal txt As String)
         ' labels fonts
         Dim pointstrsize As Integer = 70 * rect.Height / 100
         Dim pointstrfont As New Font(FontFamily.GenericSansSerif, pointstrsize)
@@ -620,9 +611,6 @@ Public Class TalrifenTools_cls
             ' draws that line afterwards.
             oppensp(LineId - 1).DashStyle = oppensp_style(LineId - 1)
             .DrawLine(oppensp(LineId - 1), x1, y1, x2, y1)
-
-            x1 = rect.X + 1.5 * rect.Height
-            y1 = rect.Y
 
             rect3.X = rect.X + 1.5 * rect.Height
             rect3.Y = rect.Y
@@ -651,7 +639,7 @@ Public Class TalrifenTools_cls
         '...........values to get drawing limits ..........
 
         ' Elevation limit
-        Dim TElim_max, TEclim_min, TClim_max, TClim_min As Double
+        Dim TElim_max, TElim_min, TClim_max, TClim_min As Double
 
         ' left limit to the minimum discharge temperature   
         Dim xmin2 As Integer
@@ -668,27 +656,27 @@ Public Class TalrifenTools_cls
         Select Case Ref.ToUpper
             Case "R22"
                 TElim_max = TEmax_T(0)
-                TEclim_min = TEmin_T(0)
+                TElim_min = TEmin_T(0)
                 TClim_max = TCmax_T(0)
                 TClim_min = TCmin_T(0)
             Case "R134A"
                 TElim_max = TEmax_T(1)
-                TEclim_min = TEmin_T(1)
+                TElim_min = TEmin_T(1)
                 TClim_max = TCmax_T(1)
                 TClim_min = TCmin_T(1)
             Case "R404A"
                 TElim_max = TEmax_T(2)
-                TEclim_min = TEmin_T(2)
+                TElim_min = TEmin_T(2)
                 TClim_max = TCmax_T(2)
                 TClim_min = TCmin_T(2)
             Case "R507"
                 TElim_max = TEmax_T(3)
-                TEclim_min = TEmin_T(3)
+                TElim_min = TEmin_T(3)
                 TClim_max = TCmax_T(3)
                 TClim_min = TCmin_T(3)
             Case "R407C"
                 TElim_max = TEmax_T(4)
-                TEclim_min = TEmin_T(4)
+                TElim_min = TEmin_T(4)
                 TClim_max = TCmax_T(4)
                 TClim_min = TCmin_T(4)
         End Select
@@ -700,11 +688,11 @@ Public Class TalrifenTools_cls
         ymin2 = rect.Height * 5 / 100
         ymax2 = rect.Height * 90 / 100
         ' units of pix in the selected rectangle and temperatures
-        xunit = (xmax2 - xmin2) / (TElim_max - TEclim_min)
+        xunit = (xmax2 - xmin2) / (TElim_max - TElim_min)
         yunit = (ymax2 - ymin2) / (TClim_max - TClim_min)
 
         ' draw actual point also in Grphcs
-        xc = xmin2 + (TE - 1 - TEclim_min) * xunit
+        xc = xmin2 + (TE - 1 - TElim_min) * xunit
         ' The bounding box starts at (TE - 1, TC + 1) and measures 2 °C by 2 °C, so the dot is
         ' centred on (TE, TC) with a 1 °C radius.
         yc = ymax2 - (TC + 1 - TClim_min) * yunit
