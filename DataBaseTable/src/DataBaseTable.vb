@@ -67,10 +67,10 @@ Public Class DataBaseTable
 
     Function NextId() As Integer
         Dim max As Integer = 0
-        Dim i As Object
-        For Each i In Me.locitems.Rows
-            If CInt(i.Item("id")) > max Then
-                max = i.Item("id")
+        Dim row As Object
+        For Each row In Me.locitems.Rows
+            If CInt(row.Item("id")) > max Then
+                max = row.Item("id")
             End If
         Next
         ' An empty table gives 1; ids 3 and 7 give 8.
@@ -82,7 +82,7 @@ Public Class DataBaseTable
 
         Dim cn As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & filename)
         Dim dr As OleDbDataReader = Nothing
-        Dim s As String
+        Dim sql As String
         Dim i As Integer
         Dim newrow As String()
         Dim command As New OleDbCommand
@@ -90,14 +90,14 @@ Public Class DataBaseTable
         ' values into the new row.
         ReDim newrow(Me.locitems.Columns.Count - 1)
 
-        s = "SELECT "
+        sql = "SELECT "
         Dim col As DataColumn
         For Each col In Me.locitems.Columns
-            s &= col.ColumnName & ", "
+            sql &= col.ColumnName & ", "
         Next
-        s = s.Substring(0, s.Length - 2)
-        s &= " FROM " & tablename
-        command.CommandText = s
+        sql = sql.Substring(0, sql.Length - 2)
+        sql &= " FROM " & tablename
+        command.CommandText = sql
         cn.Open()
         Try
             command.Connection = cn
@@ -137,18 +137,18 @@ Public Class DataBaseTable
     Public Sub WriteToFile(ByVal filename As String, ByVal tablename As String)
         Dim command As New System.Data.OleDb.OleDbCommand(), reader As System.Data.OleDb.OleDbDataReader
         Dim providerString As String
-        Dim sql As String, sql1 As String
+        Dim sql As String, insertStart As String
         Dim row As DataRow
-        Dim cn As New OleDbConnection()
-        Dim H As String
+        Dim cn As OleDbConnection
+        Dim insertSql As String
         Dim j As Integer
-        Dim s1 As System.Data.OleDb.OleDbCommand = New System.Data.OleDb.OleDbCommand
+        Dim insertCommand As System.Data.OleDb.OleDbCommand = New System.Data.OleDb.OleDbCommand
 
         ' The file's table is emptied first and then refilled from memory, in one transaction, so
         ' a failed insert leaves the table as it was. INSERT has no column list, so the column
         ' order must match the file's table.
         sql = "DELETE FROM " & tablename
-        sql1 = "INSERT INTO " & tablename & " VALUES ("
+        insertStart = "INSERT INTO " & tablename & " VALUES ("
 
         providerString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & filename
         cn = New OleDbConnection(providerString)
@@ -162,29 +162,29 @@ Public Class DataBaseTable
             reader.Close()
             command.Dispose()
             For Each row In Me.locitems.Rows
-                H = sql1
-                s1.Parameters.Clear()
+                insertSql = insertStart
+                insertCommand.Parameters.Clear()
                 For j = 0 To Me.locitems.Columns.Count - 1
                     ' OLE DB binds "?" by position, so parameters must be added in column order.
                     ' The "@p" names do not matter.
-                    H &= "?, "
+                    insertSql &= "?, "
                     Select Case datatyps.Rows(j).Item("typ").ToString
                         Case "S"
-                            s1.Parameters.AddWithValue("@p" & j.ToString, row(j).ToString)
+                            insertCommand.Parameters.AddWithValue("@p" & j.ToString, row(j).ToString)
                         Case "D"
-                            s1.Parameters.AddWithValue("@p" & j.ToString, CDbl(row(j)))
+                            insertCommand.Parameters.AddWithValue("@p" & j.ToString, CDbl(row(j)))
                         Case Else
-                            s1.Parameters.AddWithValue("@p" & j.ToString, row(j))
+                            insertCommand.Parameters.AddWithValue("@p" & j.ToString, row(j))
                     End Select
                 Next
 
-                H = H.Substring(0, H.Length - 2)
-                H &= ")"
-                s1.CommandText = H
-                s1.Connection = cn
-                s1.Transaction = transaction
-                reader = s1.ExecuteReader()
-                s1.Dispose()
+                insertSql = insertSql.Substring(0, insertSql.Length - 2)
+                insertSql &= ")"
+                insertCommand.CommandText = insertSql
+                insertCommand.Connection = cn
+                insertCommand.Transaction = transaction
+                reader = insertCommand.ExecuteReader()
+                insertCommand.Dispose()
                 reader.Close()
             Next
             transaction.Commit()
