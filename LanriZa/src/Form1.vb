@@ -42,13 +42,7 @@ Partial Public Class Form1
     Friend WithEvents IDM_HELP_UPDATE_DB As MenuItem
     Friend WithEvents ATEXinfo_but As System.Windows.Forms.Button
 
-    ''' <summary>
-    ''' A Boolean field starts as False until code sets it.
-    ''' </summary>
     Private StartUp As Boolean
-    ''' <summary>
-    ''' An Integer field starts at 0 until code sets it.
-    ''' </summary>
     Dim nopage As Integer
 
 End Class

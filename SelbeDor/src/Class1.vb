@@ -1,6 +1,3 @@
-''' <summary>
-''' Declares no members, so it holds no state or behaviour.
-''' </summary>
 Public Class Class1
 
 End Class
