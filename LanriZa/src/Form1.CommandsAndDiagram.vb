@@ -421,7 +421,7 @@ Partial Public Class Form1
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Private Function CheckOperatingLimits2(ByVal rws() As DataRow)
+    Private Function CheckOperatingArea(ByVal rws() As DataRow) As Boolean
         Dim TEmax As Double
         Dim TEmin As Double
         Dim TCmin As Double

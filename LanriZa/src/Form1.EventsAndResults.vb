@@ -263,7 +263,7 @@ nopic:
         If (CalculationMode_combo.SelectedIndex = CalculationModeItems.Selection) Then
             CompressorRefrigerantList()
         Else
-            DefineCompressorGroupList2()
+            DefineCompressorGroupListForRefrigerant()
             CompressorGroupRefrigerantList()
         End If
         If Me.Refrigerant_combo.SelectedItem.ToString = "R407C" Then

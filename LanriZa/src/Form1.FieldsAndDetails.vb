@@ -6,7 +6,7 @@ Partial Public Class Form1
     Public detail As New DataTable
     Public optionlist As New DataTable
     Private starttimer As New Timer
-    Private starttimer2 As New Timer
+    Private startpainttimer As New Timer
 
     ''' <summary>
     ''' Switches the inputs by Project.CalcMode: 0 picks compressors from a target capacity and

@@ -9,7 +9,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' Mono raises Load again when ShowInTaskbar recreates the window in LoadAction2; the
+        ' Mono raises Load again when ShowInTaskbar recreates the window in LoadProgram; the
         ' start-up runs once.
         If StartUpForm.IsDisposed Then Exit Sub
         Me.Visible = False
@@ -17,10 +17,10 @@ Partial Public Class Form1
         ' Loading is deferred to a timer tick so the startup form can show before the slow file
         ' reads block the UI thread.
         starttimer.Interval = 500
-        AddHandler starttimer.Tick, AddressOf LoadAction2
+        AddHandler starttimer.Tick, AddressOf LoadProgram
         starttimer.Start()
     End Sub
-    Private Sub LoadAction2()
+    Private Sub LoadProgram()
         ' Stopped first so the 500 ms timer fires this load only once.
         starttimer.Stop()
 
@@ -44,7 +44,7 @@ Partial Public Class Form1
         ' Without a catalogue LoadCompressors has closed the form, and the start ends here.
         If IsDisposed Then Exit Sub
         DefineRefrigerantList()
-        DefineCompressorGroupList2()
+        DefineCompressorGroupListForRefrigerant()
         InitializeProject()
         DefineCombos()
         SetData()
@@ -55,14 +55,14 @@ Partial Public Class Form1
         Me.WindowState = FormWindowState.Normal
         SetProgramTitle()
         ' A second 500 ms delay lets the form become visible before the diagram is painted.
-        starttimer2.Interval = 500
-        AddHandler starttimer2.Tick, AddressOf LoadAction3
-        starttimer2.Start()
+        startpainttimer.Interval = 500
+        AddHandler startpainttimer.Tick, AddressOf PaintAfterLoad
+        startpainttimer.Start()
 
 
     End Sub
-    Private Sub LoadAction3()
-        starttimer2.Stop()
+    Private Sub PaintAfterLoad()
+        startpainttimer.Stop()
         PaintCurrentOperatingLimitsDiagram()
     End Sub
     Private Sub ReadOptions()

@@ -49,7 +49,7 @@ Partial Public Class Form1
     End Sub
 
 
-    Private Sub DefineCompressorGroupList2()
+    Private Sub DefineCompressorGroupListForRefrigerant()
         'Define Compressor List from Compressor table data
         Dim RefStr As String
         Dim rad As DataRow

@@ -665,7 +665,7 @@ Partial Public Class Form1
     End Function
 
     ''' <summary>
-    ''' Returns True for the first area that CheckOperatingLimits2 accepts, trying areas from 1 up
+    ''' Returns True for the first area that CheckOperatingArea accepts, trying areas from 1 up
     ''' to the highest area_id. AreaCode then holds that area's code; otherwise it stays empty.
     ''' </summary>
     Private Function CheckOperatingLimits(ByVal comp As DataRow, ByVal paint As Boolean, ByRef AreaCode As String) As Boolean
@@ -693,7 +693,7 @@ Partial Public Class Form1
             For i = 1 To nArea
                 'verifico se TE e TC sono nel limite dell'area
                 Area = OperatingLimits.locitems.Select("compr = '" & comp("CompressorName") & "' AND ref = '" & Project.Ref & "' AND area_id = '" & i.ToString & "'", "id ASC")
-                If CheckOperatingLimits2(Area) Then
+                If CheckOperatingArea(Area) Then
                     'Ok, esco e setto i valori
                     CheckOperatingLimits = True
                     AreaCode = CStr(Area(0)("areacode"))

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Shown by Form1_Load while the data files load; LoadAction2 closes it when loading is done.
+''' Shown by Form1_Load while the data files load; LoadProgram closes it when loading is done.
 ''' </summary>
 Public Class Startup_frm
     Inherits System.Windows.Forms.Form
