@@ -54,7 +54,6 @@ Public Class RefrigerantCalc_cls
     Private Declare Sub SetRefpropPas Lib "RefrigXL" (ByVal AVal As Boolean)
     Private Declare Function GetRefpropPas Lib "RefrigXL" () As Boolean
 
-    'Тө»ҝ»»ϵ
     Private Declare Function TCKPas Lib "RefrigXL" () As Double
     Private Declare Function TMinPas Lib "RefrigXL" () As Double
     Private Declare Function TMaxPas Lib "RefrigXL" () As Double
@@ -382,7 +381,6 @@ Public Class RefrigerantCalc_cls
         GetRefprop = GetRefpropPas()
 
     End Function
-    'Тө»ҝ»»ϵ
     Public Function TCK() As Double
 
         TCK = TCKPas()
