@@ -22,7 +22,7 @@ Partial Public Class Form1
         Dim imagefile As String
         Dim imagepic As Bitmap
         Dim rw, rwc As DataRow
-        Dim lineheigth As Integer
+        Dim lineheight As Integer
         Dim pfontbase, pfont12, pfont18 As Drawing.Font
         Dim rwo() As DataRow
         Dim optype As String
@@ -102,7 +102,7 @@ nopic:
             ' Text starts 1% of the height below the photo. The line height is 1/80 of the height:
             ' 990 gives 12.
             ystart = (r.Top + imagelen) + r.Height / 100
-            lineheigth = r.Height / 80
+            lineheight = r.Height / 80
             ypos = ystart
 
             'Stampa Testata della pagina.
@@ -116,7 +116,7 @@ nopic:
             PrintOneLine(ev.Graphics, s, x, ypos, pfont18)
             ' The header takes three lines. old_stringrect_y keeps the top of the option block so
             ' the power supply column starts at the same height.
-            ypos += 3 * lineheigth
+            ypos += 3 * lineheight
             old_stringrect_y = ypos
 
             'stampa opzionali
@@ -132,16 +132,16 @@ nopic:
             ' section.
             rwo = CompressorOptions.locitems.Select("CompressorName = '" & CStr(rwc("CompressorName")).Replace("'", "''") & "'", _
                                                                       "OptionStandard DESC")
-            ypos += lineheigth
+            ypos += lineheight
             ' Option lists use half the line height, computed in integers: 12 becomes 6.
-            lineheigth = 5 * lineheigth / 10
+            lineheight = 5 * lineheight / 10
 
             For Each rwoc As DataRow In rwo
                 ' The first character of the option code picks the section. An empty code makes
                 ' Substring throw.
                 optype = CStr(rwoc("OptionCode")).Substring(0, 1)
                 If optype = "A" Then
-                    ypos += lineheigth
+                    ypos += lineheight
                     If CBool(rwoc("OptionStandard")) Then
                         s(0) = GetLanguageTextPrint("STANDARD")
                     Else
@@ -167,17 +167,17 @@ nopic:
                 End If
             Next
             ' Bottom of the left column plus one line, kept so the accessories start below it.
-            new_stringrect_y = ypos + lineheigth
+            new_stringrect_y = ypos + lineheight
 
             'stampa Alimentazione
             ypos = old_stringrect_y
             s(1) = GetLanguageTextPrint("POWERSUPPLY")
             .DrawString(s(1), pfont12, Brushes.Black, x(3), ypos)
-            ypos += 2 * lineheigth
+            ypos += 2 * lineheight
             For Each rwoc As DataRow In rwo
                 optype = CStr(rwoc("OptionCode")).Substring(0, 1)
                 If optype = "V" Then
-                    ypos += lineheigth
+                    ypos += lineheight
                     If CBool(rwoc("OptionStandard")) Then
                         s(0) = GetLanguageTextPrint("STANDARD")
                     Else
@@ -196,14 +196,14 @@ nopic:
                 End If
             Next
             ' Accessories start below whichever column ended lower.
-            new_stringrect_y = System.Math.Max(new_stringrect_y, ypos + lineheigth)
+            new_stringrect_y = System.Math.Max(new_stringrect_y, ypos + lineheight)
 
             'stampa accessori
             ypos = new_stringrect_y
             For Each rwoc As DataRow In rwo
                 optype = CStr(rwoc("OptionCode")).Substring(0, 1)
                 If optype = "N" Then
-                    ypos += lineheigth
+                    ypos += lineheight
                     s(0) = ""
                     s(1) = GetLanguageTextPrint("OPTION_" & CStr(rwoc("OptionCode")))
                     If s(1).Length > 0 Then

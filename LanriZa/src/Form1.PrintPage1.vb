@@ -15,7 +15,7 @@ Partial Public Class Form1
         Dim rws() As DataRow
         Dim r, rect1, rec2 As Rectangle
         Dim x() As Integer = New Integer(2) {}
-        Dim ypos, lineheigth As Integer
+        Dim ypos, lineheight As Integer
         Dim pfontbase, pfont12, pfont18 As Drawing.Font
         Dim siunits As Boolean
         Dim group, text As String
@@ -43,7 +43,7 @@ Partial Public Class Form1
         r.Y = ev.PageBounds.Height / 20
         r.Width = ev.PageBounds.Width * 18 / 20
         r.Height = ev.PageBounds.Height * 18 / 20
-        lineheigth = r.Height / 60
+        lineheight = r.Height / 60
 
         ' Labels, indented labels and values of the left column.
         x(0) = r.X + r.Width * 2 / 100
@@ -63,91 +63,91 @@ Partial Public Class Form1
             'progetto
             Dim regx As Integer = r.X + 52 * r.Width / 100
             Dim compx As Integer = r.X + 75 * r.Width / 100
-            ypos = r.Y + lineheigth
+            ypos = r.Y + lineheight
             .DrawString(GetLanguageTextPrint("CUSTOMER"), pfont12, Brushes.Black, regx, ypos)
             .DrawString(Project.Customer, pfont12, Brushes.Black, compx, ypos)
-            ypos += lineheigth
+            ypos += lineheight
             .DrawString(GetLanguageTextPrint("PROJECT"), pfont12, Brushes.Black, regx, ypos)
             .DrawString(Project.Project, pfont12, Brushes.Black, compx, ypos)
-            ypos += lineheigth
+            ypos += lineheight
             .DrawString(GetLanguageTextPrint("SALESMANAGER"), pfont12, Brushes.Black, regx, ypos)
             .DrawString(Project.SalesManager, pfont12, Brushes.Black, compx, ypos)
 
             'compressore e refrigerante
-            ypos = rect1.Bottom + lineheigth
+            ypos = rect1.Bottom + lineheight
             .DrawString(GetLanguageTextPrint("COMPRESSOR") & "  " & group & " " & rw("CompressorName").ToString, pfont18, Brushes.Black, x(0), ypos)
-            ypos += 2 * lineheigth
+            ypos += 2 * lineheight
             PrintPage1Line(ev.Graphics, GetLanguageTextPrint("REFRIGERANT"), "", rw("Refrigerant").ToString, x, ypos, pfont12)
             ' The diagram fills the right half from this height on.
             rect1.Y = ypos
-            ypos += 2 * lineheigth
+            ypos += 2 * lineheight
 
             'condizioni operative
             PrintPage1Line(ev.Graphics, GetLanguageTextPrint("OPERATINGCONDITIONS"), "", "", x, ypos, pfont12)
-            ypos += lineheigth
+            ypos += lineheight
             PrintPage1Line(ev.Graphics, "", GetLanguageTextPrint("EVAPORATINGTEMP"), PrintValue(Project.TE, 1, UnitTypes.T, siunits), x, ypos, pfontbase)
-            ypos += lineheigth
+            ypos += lineheight
             PrintPage1Line(ev.Graphics, "", GetLanguageTextPrint("CONDENSINGTEMP"), PrintValue(Project.TC, 1, UnitTypes.T, siunits), x, ypos, pfontbase)
-            ypos += lineheigth
+            ypos += lineheight
             If Project.StandardOp Then
                 PrintPage1Line(ev.Graphics, "", GetLanguageTextPrint("STANDARDCONDITION"), "", x, ypos, pfontbase)
-                ypos += lineheigth
+                ypos += lineheight
             Else
                 ' T1Mode 0 lists the absolute temperatures, 1 the superheats above TE.
                 If Project.T1Mode = 0 Then
                     PrintPage1Line(ev.Graphics, "", GetLanguageTextPrint("EVAPORATOROUTLET"), PrintValue(Project.T1e, 1, UnitTypes.T, siunits), x, ypos, pfontbase)
-                    ypos += lineheigth
+                    ypos += lineheight
                     PrintPage1Line(ev.Graphics, "", GetLanguageTextPrint("SUCTIONTEMP"), PrintValue(Project.T1, 1, UnitTypes.T, siunits), x, ypos, pfontbase)
                 Else
                     PrintPage1Line(ev.Graphics, "", GetLanguageTextPrint("SUPERHEAT") & ", " & GetLanguageTextPrint("ATEVAPORATOR"), PrintValue(Project.T1e - Project.TE, 1, UnitTypes.dT, siunits), x, ypos, pfontbase)
-                    ypos += lineheigth
+                    ypos += lineheight
                     PrintPage1Line(ev.Graphics, "", GetLanguageTextPrint("SUPERHEAT") & ", " & GetLanguageTextPrint("ATCOMPRESSOR"), PrintValue(Project.T1 - Project.TE, 1, UnitTypes.dT, siunits), x, ypos, pfontbase)
                 End If
-                ypos += lineheigth
+                ypos += lineheight
                 ' T3Mode 0 lists the subcooling, 1 the liquid temperature.
                 If Project.T3Mode = 0 Then
                     PrintPage1Line(ev.Graphics, "", GetLanguageTextPrint("LIQUIDSUBCOOLING"), PrintValue(Project.dT3, 1, UnitTypes.dT, siunits), x, ypos, pfontbase)
                 Else
                     PrintPage1Line(ev.Graphics, "", GetLanguageTextPrint("LIQUIDTEMPERATURE"), PrintValue(Project.TC - Project.dT3, 1, UnitTypes.T, siunits), x, ypos, pfontbase)
                 End If
-                ypos += lineheigth
+                ypos += lineheight
             End If
             PrintPage1Line(ev.Graphics, "", GetLanguageTextPrint("POWERSUPPLY"), PowerList(Project.PowerSupply), x, ypos, pfontbase)
-            ypos += 2 * lineheigth
+            ypos += 2 * lineheight
 
             'valori all'evaporatore, al compressore e in condizioni standard
             PrintPage1Line(ev.Graphics, GetLanguageTextPrint("ATEVAPORATOR"), "", "", x, ypos, pfont12)
-            ypos += lineheigth
+            ypos += lineheight
             PrintPage1Line(ev.Graphics, "", GetLanguageTextPrint("COOLINGCAPACITY"), PrintValue(ToDouble(rw("QE")), 0, UnitTypes.W, siunits), x, ypos, pfontbase)
-            ypos += lineheigth
+            ypos += lineheight
             PrintPage1Line(ev.Graphics, "", GetLanguageTextPrint("POWERCONSUMPTION"), PrintValue(ToDouble(rw("P")) / 1000, 2, UnitTypes.Q, siunits), x, ypos, pfontbase)
-            ypos += lineheigth
+            ypos += lineheight
             PrintPage1Line(ev.Graphics, "", GetLanguageTextPrint("COP"), PrintValue(ToDouble(rw("COP")), 2, UnitTypes.none, siunits), x, ypos, pfontbase)
-            ypos += lineheigth
+            ypos += lineheight
             PrintPage1Line(ev.Graphics, "", GetLanguageTextPrint("MASSFLOW"), PrintValue(ToDouble(rw("G")) * 3600, 2, UnitTypes.G, siunits), x, ypos, pfontbase)
-            ypos += lineheigth
+            ypos += lineheight
             PrintPage1Line(ev.Graphics, "", GetLanguageTextPrint("ABSORBEDCURRENT"), PrintValue(ToDouble(rw("I")), 2, UnitTypes.I, siunits), x, ypos, pfontbase)
-            ypos += 2 * lineheigth
+            ypos += 2 * lineheight
 
             PrintPage1Line(ev.Graphics, GetLanguageTextPrint("ATCOMPRESSOR"), "", "", x, ypos, pfont12)
-            ypos += lineheigth
+            ypos += lineheight
             PrintPage1Line(ev.Graphics, "", GetLanguageTextPrint("COOLINGCAPACITY"), PrintValue(ToDouble(rw("QE_k")), 0, UnitTypes.W, siunits), x, ypos, pfontbase)
-            ypos += lineheigth
+            ypos += lineheight
             PrintPage1Line(ev.Graphics, "", GetLanguageTextPrint("CONDENSINGCAP"), PrintValue(ToDouble(rw("QC")) / 1000, 2, UnitTypes.Q, siunits), x, ypos, pfontbase)
-            ypos += 2 * lineheigth
+            ypos += 2 * lineheight
 
             PrintPage1Line(ev.Graphics, GetLanguageTextPrint("STANDARDCONDITION"), "", "", x, ypos, pfont12)
-            ypos += lineheigth
+            ypos += lineheight
             PrintPage1Line(ev.Graphics, "", GetLanguageTextPrint("COOLINGCAPACITY"), PrintValue(ToDouble(rw("QE_st")), 0, UnitTypes.W, siunits), x, ypos, pfontbase)
-            ypos += lineheigth
+            ypos += lineheight
             PrintPage1Line(ev.Graphics, "", GetLanguageTextPrint("POWERCONSUMPTION"), PrintValue(ToDouble(rw("P_st")) / 1000, 2, UnitTypes.Q, siunits), x, ypos, pfontbase)
-            ypos += lineheigth
+            ypos += lineheight
             PrintPage1Line(ev.Graphics, "", GetLanguageTextPrint("CONDENSINGCAP"), PrintValue(ToDouble(rw("QC_st")) / 1000, 2, UnitTypes.Q, siunits), x, ypos, pfontbase)
-            ypos += lineheigth
+            ypos += lineheight
             PrintPage1Line(ev.Graphics, "", GetLanguageTextPrint("COP"), PrintValue(ToDouble(rw("COP_st")), 2, UnitTypes.none, siunits), x, ypos, pfontbase)
-            ypos += lineheigth
+            ypos += lineheight
             PrintPage1Line(ev.Graphics, "", GetLanguageTextPrint("MASSFLOW"), PrintValue(ToDouble(rw("G_st")) * 3600, 2, UnitTypes.G, siunits), x, ypos, pfontbase)
-            ypos += lineheigth
+            ypos += lineheight
             PrintPage1Line(ev.Graphics, "", GetLanguageTextPrint("ABSORBEDCURRENT"), PrintValue(ToDouble(rw("I_st")), 2, UnitTypes.I, siunits), x, ypos, pfontbase)
 
             'limiti operativi, come li stampa LargeOperatingLimits_frm
