@@ -4,16 +4,16 @@ Public Class LargeOperatingLimits_frm
     Public Project As GlobalData
     Public points() As System.Data.DataRow
     Public pointssp() As System.Data.DataRow
-    Dim trg As New System.Windows.Forms.Timer
+    Dim drawtimer As New System.Windows.Forms.Timer
     ''' <summary>
     ''' Drawing waits 500 ms so that the picture boxes are already on screen when the timer paints
     ''' into them.
     ''' </summary>
     Private Sub LargeOperatingLimits_frm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        trg.Interval = 500
-        AddHandler trg.Tick, (AddressOf trg_hit)
-        trg.Start()
+        drawtimer.Interval = 500
+        AddHandler drawtimer.Tick, AddressOf DrawDiagram
+        drawtimer.Start()
 
     End Sub
 
@@ -22,16 +22,16 @@ Public Class LargeOperatingLimits_frm
     ''' starts the timer again.
     ''' </summary>
     Private Sub Pictures_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles OperatingLimits_pic.Paint, OperatingLimitsLegend_pic.Paint
-        trg.Start()
+        drawtimer.Start()
     End Sub
 
     Private Sub LargeOperatingLimits_frm_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
-        trg.Dispose()
+        drawtimer.Dispose()
     End Sub
 
-    Private Sub trg_hit()
+    Private Sub DrawDiagram()
         ' The timer is stopped first so that one start draws once.
-        trg.Stop()
+        drawtimer.Stop()
 
         With Me
             ' points must hold at least one row, because its first row names the compressor and
