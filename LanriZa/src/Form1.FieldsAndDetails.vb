@@ -341,9 +341,9 @@ Partial Public Class Form1
 
         Try
             ' Every language row whose "kolonne" equals the program language opens its document.
-            For Each dget As Object In LanguageNames.Item
-                If dget.item("kolonne") = ProgOptions.ProgramLanguage_string Then
-                    System.Diagnostics.Process.Start(ProgDir & "\R407Cinfo\" & dget.item("R407Cdoc"))
+            For Each language As Object In LanguageNames.Item
+                If language.item("kolonne") = ProgOptions.ProgramLanguage_string Then
+                    System.Diagnostics.Process.Start(ProgDir & "\R407Cinfo\" & language.item("R407Cdoc"))
                 End If
             Next
         Catch objException As Exception
@@ -357,9 +357,9 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub ATEXinfo_but_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ATEXinfo_but.Click
         Try
-            For Each dget As Object In LanguageNames.Item
-                If dget.item("kolonne") = ProgOptions.ProgramLanguage_string Then
-                    System.Diagnostics.Process.Start(ProgDir & "\ATEXinfo\" & dget.item("ATEXdoc"))
+            For Each language As Object In LanguageNames.Item
+                If language.item("kolonne") = ProgOptions.ProgramLanguage_string Then
+                    System.Diagnostics.Process.Start(ProgDir & "\ATEXinfo\" & language.item("ATEXdoc"))
                 End If
             Next
         Catch objException As Exception
